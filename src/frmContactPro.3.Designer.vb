@@ -1,0 +1,53 @@
+Partial Class frmContactPro
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmbCommandFieldFormInfo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents cmbUrlFormInfo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents btnGoFormInfo As System.Windows.Forms.Button
+    Friend WithEvents cmbCommandEditFormInfo As System.Windows.Forms.ComboBox
+    Friend WithEvents lblRecordCountFormInfo As System.Windows.Forms.Label
+    Friend WithEvents btnMovePreviousFormInfo As System.Windows.Forms.Button
+    Friend WithEvents btnMoveNextFormInfo As System.Windows.Forms.Button
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents tabFillForm As System.Windows.Forms.TabPage
+    Friend WithEvents chkAutoNext As System.Windows.Forms.CheckBox
+    Friend WithEvents btnGoFillFormCommand As System.Windows.Forms.Button
+    Friend WithEvents lblRecordCountFillForm As System.Windows.Forms.Label
+    Friend WithEvents btnMoveNextFillForm As System.Windows.Forms.Button
+    Friend WithEvents lblTitle1FillFormCommand As System.Windows.Forms.Label
+    Friend WithEvents btnMovePreviousFillForm As System.Windows.Forms.Button
+    Friend WithEvents cmbValue2FillFormCommand As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbCommandFillFormCommand As System.Windows.Forms.ComboBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents lblUrlFillForm As System.Windows.Forms.Label
+    Friend WithEvents cmbValue1FillFormCommand As System.Windows.Forms.ComboBox
+    Friend WithEvents wbFillForm As System.Windows.Forms.WebBrowser
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FieldName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FieldNameById As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ByIdToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddAddressByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddCityByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddMessageByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddCompanyByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddCountryByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddEmailByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddLastNameByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddNameByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddNoByIdToolStripMenuItem1ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddPhoneByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddStateByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddSubjectByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddUrlByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddZipByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddRadioByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddButtonByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddCityToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddMessageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

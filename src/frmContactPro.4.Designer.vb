@@ -1,0 +1,53 @@
+Partial Class frmContactPro
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkOnSchedule As System.Windows.Forms.CheckBox
+    Friend WithEvents wbSchedule As System.Windows.Forms.WebBrowser
+    Friend WithEvents btnAddSelected As System.Windows.Forms.Button
+    Friend WithEvents cmbContactListSchedule As System.Windows.Forms.ComboBox
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents btnResetSchedule As System.Windows.Forms.Button
+    Friend WithEvents dgHistory As System.Windows.Forms.DataGridView
+    Friend WithEvents chkAllContact As System.Windows.Forms.CheckBox
+    Friend WithEvents lblTitle2FillFormCommand As System.Windows.Forms.Label
+    Friend WithEvents lblInstructionFindContactCommand As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents cmbValue1ScheduleList As System.Windows.Forms.ComboBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents tabProgress As System.Windows.Forms.TabPage
+    Friend WithEvents tabBrowser As System.Windows.Forms.TabPage
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents lblCycle As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents lblCycleStartTime As System.Windows.Forms.Label
+    Friend WithEvents tmrRepeatSchedule As System.Windows.Forms.Timer
+    Friend WithEvents tmrPageTimeLimitGetSER As System.Windows.Forms.Timer
+    Friend WithEvents tmrPageTimeLimitFindTarget As System.Windows.Forms.Timer
+    Friend WithEvents lblAccountDateTitle As System.Windows.Forms.Label
+    Friend WithEvents lblAccountDate As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents lblAccountType As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents lblTotalScheduleAllTime As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents lblStartScheduleAllTime As System.Windows.Forms.Label
+    Friend WithEvents btnResetScheduleAllTime As System.Windows.Forms.Button
+    Friend WithEvents l As System.Windows.Forms.Label
+    Friend WithEvents lblStatusFillForm As System.Windows.Forms.Label
+    Friend WithEvents tmrPageTimeLimitSchedule As System.Windows.Forms.Timer
+    Friend WithEvents cmbStatusSchedule As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnUpgradeAccount As System.Windows.Forms.Button
+    Friend WithEvents lstResultList As System.Windows.Forms.ListBox
+    Friend WithEvents tabListSchedule As System.Windows.Forms.TabPage
+    Friend WithEvents btnGoScheduleList As System.Windows.Forms.Button
+    Friend WithEvents cmbCommandScheduleList As System.Windows.Forms.ComboBox
+    Friend WithEvents chkAllScheduleList As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents dgListSchedule As System.Windows.Forms.DataGridView
+    Friend WithEvents lblRecordCountScheduleList As System.Windows.Forms.Label
+End Class
