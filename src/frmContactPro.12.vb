@@ -144,7 +144,6 @@ Partial Public Class frmContactPro
         dgContact.Columns("oUsedStatusDate").Visible = False
         dgContact.Columns("iAlexa").Visible = False
         dgContact.Columns("dAlexaUpdated").Visible = False
-        dgContact.Columns("iContactId").Width = 0
         dgContact.Columns("sKeyword").Width = 150
         dgContact.Columns("sUrl").Width = 400
         dgContact.Columns("bSelected").Width = 50

@@ -302,7 +302,6 @@ Partial Public Class frmContactPro
         ' it.
         dgFindContact.Columns("iFindContactId").Visible = False
         dgFindContact.Columns("sUsedStatus").Visible = False
-        dgFindContact.Columns("iFindContactId").Width = 0
         dgFindContact.Columns("sUrl").Width = 300
         dgFindContact.Columns("sKeyword").Width = 200
         dgFindContact.Columns("bSelected").HeaderText = "Selected"
@@ -641,4 +640,37 @@ Partial Public Class frmContactPro
         FindContact_FindTarget_Process_FindTarget()
         FindContact_FindTarget_Process_Iterate()
     End Sub
+    Sub FindContact_FindTarget_PageTimeLimit_Logic_Init()
+        ' Each page gets 10 s before the find-target run moves on.
+        tmrPageTimeLimitFindTarget.Interval = 10 * 1000
+    End Sub
+
+    Sub FindContact_FindTarget_Process_UpdateUsedStatus(ByVal sUsedStatus As String)
+        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Process_UpdateUsedStatus")
+    End Sub
+
+    Sub FindContact_FindTarget_Process_UpdateProgress()
+        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Process_UpdateProgress")
+    End Sub
+
+    Sub FindContact_FindTarget_PageTimeLimit_Process_Start()
+        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_PageTimeLimit_Process_Start")
+    End Sub
+
+    Sub FindContact_FindTarget_Data_Open()
+        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Data_Open")
+    End Sub
+
+    Sub FindContact_FindTarget_Process_FindTarget()
+        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Process_FindTarget")
+    End Sub
+
+    Function FindContact_FindTarget_Helper_IsAContactPage(ByVal sUrl As String) As Boolean
+        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Helper_IsAContactPage")
+    End Function
+
+    Sub FindContact_GetSER_Logic_Start()
+        Throw New NotImplementedException("Issue 6: FindContact_GetSER_Logic_Start")
+    End Sub
+
 End Class

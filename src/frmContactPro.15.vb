@@ -688,4 +688,8 @@ Partial Public Class frmContactPro
 
     End Sub
 
+    Public Sub FindContact_GetSER_Logic_Init()
+        FindContact_GetSER_PageTimeLimit_Logic_Init()
+    End Sub
+
 End Class

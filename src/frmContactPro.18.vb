@@ -527,4 +527,49 @@ Partial Public Class frmContactPro
         Return bFound
     End Function
 #End Region
+#Region "FormInfo Field - Interface"
+    Public Function Contact_FormInfo_Fields_Interface_cmbCommandFieldFormInfo_Get() As String
+        Return cmbCommandFieldFormInfo.Text.Trim
+    End Function
+    Public Sub Contact_FormInfo_Fields_Interface_cmbCommandFieldFormInfo_FillOption()
+        cmbCommandFieldFormInfo.Items.Clear()
+        cmbCommandFieldFormInfo.Items.Add("Add")
+        cmbCommandFieldFormInfo.Items.Add("Update")
+        cmbCommandFieldFormInfo.Items.Add("Delete")
+        cmbCommandFieldFormInfo.Items.Add("Clear")
+    End Sub
+    Public Sub Contact_FormInfo_Fields_Data_Open()
+        sSql = "SELECT * FROM tblContactFormField WHERE iContactFormId = ?"
+        cmDb.Parameters.Clear()
+        cmDb.Parameters.AddWithValue("?", iCurContactFormId)
+        mDb.Db_Data_Execute2("Select", sSql, dtFormField)
+        cmDb.Parameters.Clear()
+    End Sub
+    Public Sub Contact_FormInfo_Fields_Interface_dgFieldsFormInfo_Init()
+        dgFieldFormInfo.DataSource = dtFormField
+        dgFieldFormInfo.Columns("iContactFormFieldId").Visible = False
+        dgFieldFormInfo.Columns("iContactFormId").Visible = False
+        dgFieldFormInfo.Columns("sFieldName").HeaderText = "Field"
+        dgFieldFormInfo.Columns("sFieldValue").HeaderText = "Value"
+    End Sub
+    Public Sub Contact_FormInfo_Fields_Interface_dgFieldsFormInfo_Fill()
+        dgFieldFormInfo.Refresh()
+    End Sub
+    Public Sub Contact_FormInfo_Fields_Interface_dgFieldsFormInfo_FillFromGrid()
+        FormInfo_Interface_cmbFieldNameFormInfo_Fill(dgFieldFormInfo.CurrentRow.Cells("sFieldName").Value.ToString)
+        FormInfo_Interface_cmbFieldValueFormInfo_Fill(dgFieldFormInfo.CurrentRow.Cells("sFieldValue").Value.ToString)
+    End Sub
+    Public Function FormInfo_Interface_cmbFieldNameFormInfo_Get() As String
+        Return cmbFieldNameFormInfo.Text.Trim
+    End Function
+    Public Sub FormInfo_Interface_cmbFieldNameFormInfo_Fill(ByVal sValue As String)
+        cmbFieldNameFormInfo.Text = sValue
+    End Sub
+    Public Function FormInfo_Interface_cmbFieldValueFormInfo_Get() As String
+        Return cmbFieldValueFormInfo.Text.Trim
+    End Function
+    Public Sub FormInfo_Interface_cmbFieldValueFormInfo_Fill(ByVal sValue As String)
+        cmbFieldValueFormInfo.Text = sValue
+    End Sub
+#End Region
 End Class

@@ -3,6 +3,11 @@ Imports WindowsApplication1.modCommon
 
 Partial Public Class frmContactPro
     Inherits System.Windows.Forms.Form
+    Private sTestPhaseFillForm As String, bOnAutoReview As Boolean, bDoNotSubmitForm As Boolean
+    Private sTestStatusSubmitCommentProgress As String
+    Private sModeContextMenu As String, sFieldValueContextMenu As String
+    Private sPhaseSchedule As String, sTestStatusSchedule As String
+    Private iOnSchedule As Long, iIntervalSchedule As Long, iContactListIdSchedule As Long
 
     ''' <summary>
     ''' Fill sets the combo text rather than selecting an item, so "By Submit Button Name" shows as
@@ -739,6 +744,179 @@ Partial Public Class frmContactPro
 
     Sub Schedule_ContactList_Interface_lstResultList_Fill(ByVal sValue As String)
         cmbContactListSchedule.Text = sValue
+    End Sub
+
+
+    Sub FillForm_Logic_Init()
+        cmbCommandFillFormCommand.Items.Clear()
+        cmbCommandFillFormCommand.Items.Add("Test")
+        cmbCommandFillFormCommand.Items.Add("Test - Do Not Submit Form")
+        cmbCommandFillFormCommand.Items.Add("Fill Form")
+        cmbCommandFillFormCommand.Items.Add("Submit Form")
+        cmbCommandFillFormCommand.Items.Add("Update Status")
+        cmbCommandFillFormCommand.Items.Add("Input Custom Value")
+        cmbCommandFillFormCommand.Items.Add("Go To Contact List Tab")
+        cmbCommandFillFormCommand.Items.Add("Go To Form Tab")
+        cmbCommandFillFormCommand.Items.Add("Open Url In Browser")
+        FillForm_Command_Custom_Logic_Reset()
+    End Sub
+
+    Function FillForm_Command_Interface_cmbCommandFillFormCommand_Get() As String
+        Return cmbCommandFillFormCommand.Text.Trim
+    End Function
+
+    Sub FillForm_Command_Interface_cmbValue1FillFormCommand_Add(ByVal sValue As String)
+        cmbValue1FillFormCommand.Items.Add(sValue)
+    End Sub
+
+    Sub FillForm_Command_Interface_cmbValue1FillFormCommand_Fill(ByVal sValue As String)
+        cmbValue1FillFormCommand.Text = sValue
+    End Sub
+
+    Sub FillForm_Command_Interface_cmbValue1FillFormCommand_FillOption_Number()
+        FillForm_Command_Interface_cmbValue1FillFormCommand_Clear()
+        For i = 0 To 9
+            FillForm_Command_Interface_cmbValue1FillFormCommand_Add(i)
+        Next
+    End Sub
+
+    Function FillForm_Interface_chkAutoNext_Get() As Boolean
+        Return chkAutoNext.CheckState
+    End Function
+
+    Sub FillForm_Interface_lblRecordCountFillForm_Fill()
+        lblRecordCountFillForm.Text = "Record " & iCurIndexFormInfo + 1 & " of " & dtFormInfo.Rows.Count
+    End Sub
+
+    Sub FillForm_Interface_lblUrlFillForm_Fill(ByVal sValue As String)
+        lblUrlFillForm.Text = sValue
+    End Sub
+
+    Sub Schedule_Interface_cmbContactListSchedule_FillOption()
+        cmbContactListSchedule.Items.Clear()
+        sSql = "SELECT sContactListName FROM tblContactList WHERE iCategoryId = ? ORDER BY sContactListName"
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iCurCategoryId)
+        Db_Data_Execute("Select", sSql)
+        cmCategory.Parameters.Clear()
+        For i As Integer = 0 To mDb.dtQuery.Rows.Count - 1
+            Schedule_Interface_cmbContactListSchedule_Add(mDb.dtQuery.Rows(i)("sContactListName"))
+        Next
+    End Sub
+
+    Function Schedule_Interface_cmbContactListSchedule_Get() As String
+        Return cmbContactListSchedule.Text.Trim
+    End Function
+
+    Sub Schedule_Interface_cmbContactListSchedule_FillSelected()
+        cmbContactListSchedule.Text = Contact_List_Helper_GetContactListName(iContactListIdSchedule)
+    End Sub
+
+    Sub Schedule_ContactList_Interface_lstResultList_FillOption(ByVal sContactListName As String)
+        Dim iContactListId As Long = Contact_List_Helper_GetContactListId(sContactListName)
+        lstResultList.Items.Clear()
+        sSql = "SELECT sUrl FROM tblContactForm WHERE iContactListId = ? ORDER BY sUrl"
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iContactListId)
+        Db_Data_Execute("Select", sSql)
+        cmCategory.Parameters.Clear()
+        For i As Integer = 0 To mDb.dtQuery.Rows.Count - 1
+            lstResultList.Items.Add(mDb.dtQuery.Rows(i)("sUrl"))
+        Next
+    End Sub
+
+    Sub Schedule_Repeat_Logic_Init()
+        If iIntervalSchedule > 0 Then tmrRepeatSchedule.Interval = iIntervalSchedule * 60 * 1000
+        Schedule_Stat_Interface_lblCycle_Fill("-")
+        Schedule_Stat_Interface_lblCycleStartTime_Fill("-")
+    End Sub
+
+    ' The repeat runs only while the schedule is on and has an interval.
+    Sub Schedule_Repeat_Process_Check()
+        tmrRepeatSchedule.Enabled = Schedule_Interface_chkOnSchedule_Get() And iIntervalSchedule > 0
+    End Sub
+
+    Sub Schedule_Stat_Logic_Init()
+        sCurIndexSchedule = "-"
+        Schedule_Stat_Interface_lblIndexSchedule_Fill()
+        iTotalSubmitAllTime = mDb.Db_GetDataLong(0, "SELECT iValue FROM tblValue WHERE sCategory = 'Schedule' AND sGroup = 'AllTimeStat' AND sDesc = 'TotalSubmit'", "iValue")
+        Schedule_Stat_Interface_lblTotalScheduleAllTime_Fill()
+        Schedule_Stat_Interface_lblStartScheduleAllTime_Fill()
+    End Sub
+
+    ' Each page gets 30 s to confirm before the run moves on.
+    Sub Schedule_Submit_PageTimeLimit_Process_Init()
+        tmrPageTimeLimitSchedule.Interval = 30 * 1000
+        tmrPageTimeLimitSchedule.Enabled = False
+    End Sub
+
+    Sub Schedule_List_Process_Init()
+        cmbCommandScheduleList.Items.Clear()
+        cmbCommandScheduleList.Items.Add("Refresh")
+        cmbCommandScheduleList.Text = "Refresh"
+        sSql = "SELECT sUrl, sTestStatus, sUsedStatus, oStartDate FROM tblContactForm WHERE iContactListId = ? ORDER BY sUrl"
+        cmDb.Parameters.Clear()
+        cmDb.Parameters.AddWithValue("?", iContactListIdSchedule)
+        mDb.Db_Data_Execute2("Select", sSql, rsListSchedule)
+        cmDb.Parameters.Clear()
+        dgListSchedule.DataSource = rsListSchedule
+        lblRecordCountScheduleList.Text = rsListSchedule.Rows.Count & " Record(s)"
+    End Sub
+
+    Sub Schedule_Stat_Logic_Reset()
+        Throw New NotImplementedException("Issue 8: Schedule_Stat_Logic_Reset")
+    End Sub
+
+    Sub Schedule_Stat_Logic_ResetAllTime()
+        Throw New NotImplementedException("Issue 8: Schedule_Stat_Logic_ResetAllTime")
+    End Sub
+
+    Sub Schedule_Stat_Process_SetStat()
+        Throw New NotImplementedException("Issue 8: Schedule_Stat_Process_SetStat")
+    End Sub
+
+    Sub Schedule_Submit_Process_Reset()
+        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_Reset")
+    End Sub
+
+    Sub Schedule_Submit_Process_Start()
+        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_Start")
+    End Sub
+
+    Sub Schedule_Submit_Process_Next()
+        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_Next")
+    End Sub
+
+    Sub Schedule_Submit_Process_FillForm()
+        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_FillForm")
+    End Sub
+
+    Function Schedule_Submit_Process_SubmitForm() As Boolean
+        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_SubmitForm")
+    End Function
+
+    Sub Schedule_Submit_Process_HandleDocumentCompleted_AtConfirmPhase()
+        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_HandleDocumentCompleted_AtConfirmPhase")
+    End Sub
+
+    Sub Schedule_Submit_PageTimeLimit_Process_Start()
+        Throw New NotImplementedException("Issue 8: Schedule_Submit_PageTimeLimit_Process_Start")
+    End Sub
+
+    Sub FillForm_ContextMenu_Logic_Add()
+        Throw New NotImplementedException("Issue 7: FillForm_ContextMenu_Logic_Add")
+    End Sub
+
+    Sub FillForm_Logic_GoToContactListTab()
+        Throw New NotImplementedException("Issue 7: FillForm_Logic_GoToContactListTab")
+    End Sub
+
+    Sub FillForm_Logic_GoToFormTab()
+        Throw New NotImplementedException("Issue 7: FillForm_Logic_GoToFormTab")
+    End Sub
+
+    Sub FillForm_Logic_OpenUrlInBrowser()
+        Throw New NotImplementedException("Issue 7: FillForm_Logic_OpenUrlInBrowser")
     End Sub
 
 End Class

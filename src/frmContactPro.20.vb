@@ -171,8 +171,8 @@ Partial Public Class frmContactPro
             sSql = "SELECT sKeywordListName FROM tblKeywordList WHERE iCategoryId = " & iCurCategoryId & " ORDER BY sKeywordListName"
             Db_Data_Execute("Select", sSql)
 
-            For l = 0 To mDb.dtQuery.Rows.Count - 1
-                OutputInput_Interface_cmbValue1Output_List_Add(mDb.dtQuery.Rows(l)("sKeywordListName"))
+            For i = 0 To mDb.dtQuery.Rows.Count - 1
+                OutputInput_Interface_cmbValue1Output_List_Add(mDb.dtQuery.Rows(i)("sKeywordListName"))
             Next
 
         ElseIf OutputInput_Interface_cmbCommandOutput_Get() = "Url List" Then
@@ -180,8 +180,8 @@ Partial Public Class frmContactPro
             sSql = "SELECT sContactListName FROM tblContactList WHERE iCategoryId = " & iCurCategoryId & " ORDER BY sContactListName"
             Db_Data_Execute("Select", sSql)
 
-            For l = 0 To mDb.dtQuery.Rows.Count - 1
-                OutputInput_Interface_cmbValue1Output_List_Add(mDb.dtQuery.Rows(l)("sContactListName"))
+            For i = 0 To mDb.dtQuery.Rows.Count - 1
+                OutputInput_Interface_cmbValue1Output_List_Add(mDb.dtQuery.Rows(i)("sContactListName"))
             Next
         End If
     End Sub
@@ -359,8 +359,8 @@ Partial Public Class frmContactPro
         Dim sSql As String
         sSql = "SELECT sContactListName FROM tblContactList WHERE iCategoryId = " & iCurCategoryId & " ORDER BY sContactListName"
         Db_Data_Execute("Select", sSql)
-        For l = 0 To mDb.dtQuery.Rows.Count - 1
-            OutputInput_Interface_cmbValue1Output_List_Add(mDb.dtQuery.Rows(l)("sContactListName"))
+        For i = 0 To mDb.dtQuery.Rows.Count - 1
+            OutputInput_Interface_cmbValue1Output_List_Add(mDb.dtQuery.Rows(i)("sContactListName"))
         Next
     End Sub
 

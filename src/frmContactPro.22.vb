@@ -4,6 +4,10 @@ Imports System.Data.OleDb
 
 Partial Public Class frmContactPro
     Inherits System.Windows.Forms.Form
+    Private lIndexImport As Long, lIndexImport2 As Long
+    Private iContactListIdSearch As Long, iContactIdSearch As Long, iCategoryIdSearch As Long
+    Private bOnSearch As Boolean
+    Private sAppName As String
 
 #Region "Function Import"
     '*****************************************************************************

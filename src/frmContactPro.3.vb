@@ -1,4 +1,6 @@
 Partial Public Class frmContactPro
+    Private iCountAccount As Long
+    Private sCountAccount As String
     Public Function App_Account_Process_Check() As Boolean
         Dim bCodeResult As Boolean = True
         ' Each check counts one use. With a limit of 5000, the 5001st call fails.

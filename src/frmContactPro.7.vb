@@ -1,5 +1,6 @@
 Imports Microsoft.Win32
 Partial Public Class frmContactPro
+    Private sConnectMode As String
     Private Sub frmContactPro_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         gsAppTitle = "ContactPro"
         sConnectMode = "Access"

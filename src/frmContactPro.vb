@@ -53,7 +53,7 @@ Partial Public Class frmContactPro
     Private cmCategory As New OleDb.OleDbCommand
     Private daCategory As New OleDb.OleDbDataAdapter
     Private dtCategory As New DataTable
-    Private lCurIndexCategory As Long = 0, lRecordCountCategory As Long = 0, lLocalRecordCount As Long = 0
+    Private lCurIndexCategory As Long = 0
 #End Region
 
 #Region "Keywords"

@@ -197,9 +197,8 @@ Module mDb
 
         If cnDb.State = ConnectionState.Closed Then
             cnDb.ConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & sDirectory & "\ContactPro.dat"
+            cnDb.Open()
         End If
-
-        cnDb.Open()
 
     End Sub
 

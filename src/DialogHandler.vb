@@ -1,0 +1,2 @@
+Public Class DialogHandler
+End Class

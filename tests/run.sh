@@ -1,0 +1,12 @@
+#!/usr/bin/env bash
+# Builds the program, the web stand-in and the tests, then runs every test under Mono with a
+# fresh HOME (so Mono's registry and ApplicationData start empty, as on a new install).
+# Needs a display: DISPLAY is used as set, else :99.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+export DOTNET_NOLOGO=1 DOTNET_CLI_TELEMETRY_OPTOUT=1 MONO_IOMAP=all
+dotnet build stubs/web/Web.vbproj -c Release -v q -nologo
+dotnet build tests/ContactPro.Tests.vbproj -c Release -v q -nologo
+export NUGET_PACKAGES="${NUGET_PACKAGES:-$HOME/.nuget/packages}"
+HOME="$(mktemp -d)" DISPLAY="${DISPLAY:-:99}" \
+  dotnet test tests/ContactPro.Tests.vbproj -c Release --no-build --logger "console;verbosity=normal" "$@"
