@@ -6,9 +6,11 @@
 #    ApplicationData/ContactPro.dat, which Mono puts at ${XDG_CONFIG_HOME:-$HOME/.config};
 #    it is loaded from src/ContactPro.sql with the sqlite3 command (Debian package sqlite3);
 # 3. starts the stand-in for the outside servers (stubs/web) on a free port unless one is
-#    already running, and points the program at it through http_proxy;
-# 4. puts stubs/bin first on PATH (xdg-open: stand-in for the default browser; it records
-#    URLs in ${XDG_OPEN_LOG:-$HOME/xdg-open.log});
+#    already running, and points the program at it through http_proxy; the sample sites record
+#    each form post in ${XDG_STATE_HOME:-$HOME/.local/state}/contactpro/web-posts.txt;
+# 4. puts stubs/bin first on PATH (xdg-open: stand-in for the default browser, which the
+#    program's Process.Start(url) runs through stubs/Process.vb; it records URLs in
+#    ${XDG_OPEN_LOG:-$HOME/xdg-open.log});
 # 5. runs mono src/bin/Release/net48/ContactPro.exe with the given arguments, and stops the
 #    stand-in when the program exits (only if this script started it).
 #
@@ -28,6 +30,7 @@ STATE_DIR="${XDG_STATE_HOME:-$HOME/.local/state}/contactpro"
 WEB_RUN="$CACHE_DIR/web.run"         # "PID PORT" of the stand-in this machine's user runs
 WEB_LOG="$CACHE_DIR/web.log"         # its request log
 WEB_STATE="$STATE_DIR/web-logins.txt" # last sign-in day per user (first of a day: Reset:Yes)
+WEB_POSTS="$STATE_DIR/web-posts.txt"  # the sample sites' form posts, one a line
 CONFIG_DIR="${XDG_CONFIG_HOME:-$HOME/.config}"
 DB="$CONFIG_DIR/ContactPro.dat"
 SQL="$ROOT/src/ContactPro.sql"
@@ -104,7 +107,7 @@ if [ -z "$WEB_PORT" ]; then
     last=$((port + 100))
     while [ "$port" -le "$last" ]; do
         if port_busy "$port"; then port=$((port + 1)); continue; fi
-        mono "$WEB_EXE" "$port" "$ROOT/stubs/web/data" "$WEB_STATE" >> "$WEB_LOG" 2>&1 &
+        mono "$WEB_EXE" "$port" "$ROOT/stubs/web/data" "$WEB_STATE" "$WEB_POSTS" >> "$WEB_LOG" 2>&1 &
         pid=$!
         for _ in $(seq 1 60); do
             if web_probe "$port"; then WEB_PID="$pid"; break; fi

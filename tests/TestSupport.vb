@@ -55,7 +55,9 @@ Public Module TestSupport
         Return dt
     End Function
 
-    Private oWebProcess As Process
+    ' A System.Diagnostics.Process, named through reflection and used late-bound: the program's
+    ' stubs/Process.vb declares a class of that name too, which makes the name ambiguous here.
+    Private oWebProcess As Object
     Private iWebPort As Integer
 
     ' Starts the web stand-in once for the run, on a free loopback port, and sends the program's
@@ -67,7 +69,7 @@ Public Module TestSupport
             iWebPort = CType(oListener.LocalEndpoint, IPEndPoint).Port
             oListener.Stop()
             Dim sExe As String = Path.Combine(RepoRoot, "stubs", "web", "bin", "Release", "net48", "Web.exe")
-            oWebProcess = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ " & iWebPort) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            oWebProcess = GetType(ProcessStartInfo).Assembly.GetType("System.Diagnostics.Process").GetMethod("Start", {GetType(ProcessStartInfo)}).Invoke(Nothing, {New ProcessStartInfo("mono", """" & sExe & """ " & iWebPort) With {.UseShellExecute = False, .RedirectStandardOutput = True}})
             AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not oWebProcess.HasExited Then oWebProcess.Kill()
             oWebProcess.BeginOutputReadLine()
             Dim dtEnd As Date = Now.AddSeconds(20)

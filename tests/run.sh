@@ -5,6 +5,8 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 export DOTNET_NOLOGO=1 DOTNET_CLI_TELEMETRY_OPTOUT=1 MONO_IOMAP=all
+# stubs/bin/xdg-open stands in for the default browser (it records URLs in ~/xdg-open.log).
+export PATH="$PWD/stubs/bin:$PATH"
 dotnet build stubs/web/Web.vbproj -c Release -v q -nologo
 dotnet build tests/ContactPro.Tests.vbproj -c Release -v q -nologo
 export NUGET_PACKAGES="${NUGET_PACKAGES:-$HOME/.nuget/packages}"

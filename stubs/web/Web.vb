@@ -1,13 +1,16 @@
 ' Stand-in for the outside servers the program talks to (the vendor's sign-in and ad service,
-' and later search engines and sample sites), which can't be had here. The program reaches it
-' through the http_proxy setting (Mono's WebRequest.DefaultWebProxy reads it), so requests
-' arrive in proxy form with absolute URLs and the original host is known.
+' Google, Yahoo and Bing search, Google Suggest, Alexa, and the sites found), which can't be
+' had here. The program reaches it through the http_proxy setting (Mono's
+' WebRequest.DefaultWebProxy reads it), so requests arrive in proxy form with absolute URLs and
+' the original host is known.
 '
-' Usage: mono Web.exe [port [data-folder [state-file]]]
+' Usage: mono Web.exe [port [data-folder [state-file [posts-file]]]]
 '   port        default 8089; listens on http://*:port/
 '   data-folder default stubs/web/data next to Web.vbproj
 '   state-file  optional; when given, the last sign-in day of each user is recorded there
 '               and the first sign-in of a day answers Reset:Yes
+'   posts-file  where the sample sites record each form post (Sites.vb); default
+'               $CONTACTPRO_WEB_POSTS, else ${XDG_STATE_HOME:-$HOME/.local/state}/contactpro/web-posts.txt
 '
 ' This file holds the listener, the request/answer types and the dispatcher. Each outside host
 ' gets its own handler functions in its own file (Vendor.vb, ...), registered in Routes_Init.
@@ -111,6 +114,11 @@ Public Module Web
     ' One line per outside host; handlers live in that host's file.
     Sub Routes_Init()
         Vendor_Routes_Init()
+        Google_Routes_Init()
+        Yahoo_Routes_Init()
+        Bing_Routes_Init()
+        Alexa_Routes_Init()
+        Sites_Routes_Init()
     End Sub
 
     Function Main(ByVal args() As String) As Integer
@@ -129,6 +137,13 @@ Public Module Web
         If args.Length > 2 AndAlso args(2).Length > 0 Then
             StateFile = IO.Path.GetFullPath(args(2))
         End If
+        PostsFile = If(args.Length > 3 AndAlso args(3).Length > 0, args(3), Environment.GetEnvironmentVariable("CONTACTPRO_WEB_POSTS"))
+        If String.IsNullOrEmpty(PostsFile) Then
+            Dim state As String = Environment.GetEnvironmentVariable("XDG_STATE_HOME")
+            If String.IsNullOrEmpty(state) Then state = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".local", "state")
+            PostsFile = IO.Path.Combine(state, "contactpro", "web-posts.txt")
+        End If
+        PostsFile = IO.Path.GetFullPath(PostsFile)
         If Not Directory.Exists(DataFolder) Then
             Console.Error.WriteLine("web: data folder not found: " & DataFolder)
             Return 2
@@ -144,7 +159,7 @@ Public Module Web
             Console.Error.WriteLine("web: cannot listen on port " & port & ": " & ex.Message)
             Return 1
         End Try
-        Log("listening on http://*:" & port & "/ data=" & DataFolder & If(StateFile Is Nothing, "", " state=" & StateFile))
+        Log("listening on http://*:" & port & "/ data=" & DataFolder & If(StateFile Is Nothing, "", " state=" & StateFile) & " posts=" & PostsFile)
 
         While listener.IsListening
             Dim ctx As HttpListenerContext
