@@ -72,6 +72,7 @@ Public Module TestSupport
             oWebProcess = GetType(ProcessStartInfo).Assembly.GetType("System.Diagnostics.Process").GetMethod("Start", {GetType(ProcessStartInfo)}).Invoke(Nothing, {New ProcessStartInfo("mono", """" & sExe & """ " & iWebPort) With {.UseShellExecute = False, .RedirectStandardOutput = True}})
             AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not oWebProcess.HasExited Then oWebProcess.Kill()
             oWebProcess.BeginOutputReadLine()
+            File.WriteAllText(Path.Combine(Environment.GetEnvironmentVariable("HOME"), "web.pid"), oWebProcess.Id.ToString())
             Dim dtEnd As Date = Now.AddSeconds(20)
             Do
                 Try

@@ -10,5 +10,10 @@ export PATH="$PWD/stubs/bin:$PATH"
 dotnet build stubs/web/Web.vbproj -c Release -v q -nologo
 dotnet build tests/ContactPro.Tests.vbproj -c Release -v q -nologo
 export NUGET_PACKAGES="${NUGET_PACKAGES:-$HOME/.nuget/packages}"
-HOME="$(mktemp -d)" DISPLAY="${DISPLAY:-:99}" \
-  dotnet test tests/ContactPro.Tests.vbproj -c Release --no-build --logger "console;verbosity=normal" "$@"
+TEST_HOME="$(mktemp -d)"
+rc=0
+HOME="$TEST_HOME" DISPLAY="${DISPLAY:-:99}" \
+  dotnet test tests/ContactPro.Tests.vbproj -c Release --no-build --logger "console;verbosity=normal" "$@" || rc=$?
+# The web stand-in the tests started (its pid is in web.pid) ends with them.
+[ -f "$TEST_HOME/web.pid" ] && kill "$(cat "$TEST_HOME/web.pid")" 2>/dev/null
+exit $rc
