@@ -37,7 +37,7 @@ Partial Public Class frmContactPro
         MessageList_Logic_Init()
         OutputInput_Process_Init()
 
-
+        Country_Process_Init()
         Bookmark_Process_Init()
         Setting_Process_Init()
         SettingList_Process_Init()

@@ -142,7 +142,7 @@ Partial Public Class frmContactPro
 
 #Region "Bookmark"
 
-    Private Sub chkOn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkOn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkOn.CheckedChanged
         Bookmark_Process_UpdateCheckedChanged()
     End Sub
 
@@ -150,12 +150,14 @@ Partial Public Class frmContactPro
         Bookmark_Process_ViewModeUpdateCheckedChanged()
     End Sub
 
-    Private Sub btnBookmark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBookmark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBookmark.Click
         Bookmark_Process_SetBookmark()
     End Sub
 
-    Private Sub btnGoTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Category_Process_GoToCategory(Bookmark_Interface_lblCurrentCategory_Get())
+    Private Sub btnGoTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGoTo.Click
+        Country_Process_GoToCountry(Country_Helper_GetCountryNameFromId(iCurCountryIdBookmark))
+        Country_Process_Fill()
+        Category_Process_GoToCategory(Category_Helper_GetCategoryNameFromId(iCurCategoryIdBookmark))
         Category_Process_Fill()
     End Sub
 
@@ -282,6 +284,8 @@ Partial Public Class frmContactPro
         Db_Data_Execute("Update", sQuery)
         sQuery = "UPDATE tblValue SET iValue = " & iCurCategoryId & " WHERE sGroup = 'BookMark' AND sDesc = 'CurCategory'"
         Db_Data_Execute("Update", sQuery)
+        iCurCountryIdBookmark = iCurCountryId
+        iCurCategoryIdBookmark = iCurCategoryId
 
         ''Update Current Category label
         Bookmark_Interface_lblCurrentCategory_Fill(Category_Interface_CmbNameCategory_Get() & " ," & Country_Interface_CmbCountry_Get())
@@ -314,7 +318,7 @@ Partial Public Class frmContactPro
 
 #Region "Country"
 
-    Private Sub cmbCountry_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbCountry_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCountry.SelectedIndexChanged
         ''Fill Necesary Information
         Country_Process_GoToCountry(Country_Interface_CmbCountry_Get())
         iCurCountryId = Country_Helper_GetCountryId(Country_Interface_CmbCountry_Get())
@@ -476,7 +480,7 @@ Partial Public Class frmContactPro
         Return Me.cmbCountry.Text.Trim
     End Function
 
-    Private Sub btnGoCountryEdit_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnGoCountryEdit_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGoCountryEdit.Click
 
         ' These exact strings must match the items added in Country_Edit_Process_Init, including
         ' case and spacing.
@@ -564,8 +568,9 @@ Partial Public Class frmContactPro
 
         ''Refill Option
         Country_Process_FillOpt()
+        Country_Data_Open()
+        Country_Process_GoToCountry(Country_Interface_CmbCountry_Get())
         Country_Process_Fill()
-        Category_Process_GoToCategory(Country_Interface_CmbCountry_Get())
     End Sub
 
     Public Sub Country_Edit_Logic_Delete()
@@ -590,6 +595,8 @@ Partial Public Class frmContactPro
         ' list is rebuilt.
         Country_Interface_CmbCountry_Fill("")
         Country_Process_FillOpt()
+        Country_Data_Open()
+        Country_Process_GoToCountry(Country_Interface_CmbCountry_Get())
         Country_Process_Fill()
 
     End Sub
@@ -653,7 +660,7 @@ Partial Public Class frmContactPro
 
 #Region "Category"
 
-    Private Sub cmbNameCategory_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbNameCategory_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbNameCategory.SelectedIndexChanged
         ''Fill Nescessary
 
         Category_Process_GoToCategory(Category_Interface_CmbNameCategory_Get())

@@ -96,9 +96,9 @@ Partial Public Class frmContactPro
         Else
             Category_Edit_Process_Update()
             Category_Data_Requery()
+            Category_Process_GoToCategory(Category_Interface_CmbNameCategory_Get())
             Category_Process_Fill()
             Category_Process_FillOpt()
-            Category_Process_GoToCategory(Category_Interface_CmbNameCategory_Get())
         End If
     End Sub
 
@@ -134,7 +134,7 @@ Partial Public Class frmContactPro
     ''' </summary>
     Sub Category_Edit_Logic_MoveCategory()
         Country_Edit_Process_MoveCountry()
-        Category_Process_Fill()
+        Country_Process_Fill()
         Category_Process_FillOpt()
     End Sub
 #End Region
@@ -327,7 +327,7 @@ Partial Public Class frmContactPro
     ''' <summary>
     ''' Dispatches on the command combo text. An unrecognised text does nothing.
     ''' </summary>
-    Private Sub btnGoContactList_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoContactList.Click
+    Private Sub btnGoContactList_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoCategoryEdit.Click
         If Category_Edit_Interface_CmbCategoryEdit_Get() = "" Then
             MsgBox("Empty Command, Please Select A Command")
         ElseIf Category_Edit_Interface_CmbCategoryEdit_Get() = "Add" Then
