@@ -17,6 +17,7 @@ Partial Public Class frmContactPro
             lblNoteKeywordCommand.Text = "[Enter Phrase]"
             Keyword_Command_Interface_cmbValue1KeywordCommand_Clear()
         ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Filter Result - By Volume - >=" Or Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Filter Result - By Volume - <=" Then
+            lblNoteKeywordCommand.Visible = True
             lblNoteKeywordCommand.Text = "[Enter Volume]"
             Keyword_Command_Interface_cmbValue1KeywordCommand_FillOptionNumber()
         ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Import Keyword" Then
@@ -36,7 +37,11 @@ Partial Public Class frmContactPro
         ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Select Result - By Status" Then
             lblNoteKeywordCommand.Visible = True
             lblNoteKeywordCommand.Text = "[Select Status]"
-            Keyword_Command_Interface_cmbValue1KeywordCommand_FillOptionStatus()
+            Keyword_Command_SelectByStatus_Process_FillOpt()
+        ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Select Result - By Note" Then
+            lblNoteKeywordCommand.Visible = True
+            lblNoteKeywordCommand.Text = "[Select Note]"
+            Keyword_Command_SelectByNote_Process_FillOpt()
 
         ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Send Result To Output - Add" Or Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Send Result To Output - New" Then
 
@@ -286,7 +291,7 @@ Partial Public Class frmContactPro
 
     Private Sub Keyword_Command_DeleteDuplicate_Logic_DeleteDuplicate()
         Keyword_Command_DeleteDuplicate_Process_DeleteDuplicate()
-        Contact_List_Process_Fill()
+        Keyword_Keyword_Process_Fill()
     End Sub
 
     Public Sub Keyword_Command_DeleteDuplicate_Process_DeleteDuplicate()

@@ -18,10 +18,11 @@ Partial Public Class frmContactPro
         ElseIf Keyword_List_Interface_CmbCommandKeyword_List_Get() = "Delete" Then
             Keyword_List_Logic_Delete()
         ElseIf Keyword_List_Interface_CmbCommandKeyword_List_Get() = "Quick Delete" Then
-            Keyword_List_Process_Edit_QuickDelete()
+            Keyword_List_Logic_QuickDelete()
         ElseIf Keyword_List_Interface_CmbCommandKeyword_List_Get() = "Clear" Then
             Keyword_List_Logic_Clear()
         ElseIf Keyword_List_Interface_CmbCommandKeyword_List_Get() = "Refresh" Then
+            Keyword_List_Logic_Refresh()
 
         End If
     End Sub
@@ -287,7 +288,7 @@ Partial Public Class frmContactPro
 #End Region
 #End Region
 
-    Private Sub dgKeyword_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgKeyword_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgKeyword.CellContentClick
         If dgKeyword.CurrentCell.ColumnIndex = 3 Then Keyword_Selected_Process_UpdateSelected()
     End Sub
 
@@ -321,6 +322,7 @@ Partial Public Class frmContactPro
         ElseIf Keyword_Keyword_Interface_cmbCommandKeyword_Get() = "Clear" Then
             Keyword_Keyword_Logic_Clear()
         ElseIf Keyword_Keyword_Interface_cmbCommandKeyword_Get() = "Refresh" Then
+            Keyword_Keyword_Process_Fill()
 
         End If
     End Sub

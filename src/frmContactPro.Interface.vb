@@ -403,6 +403,8 @@ Partial Public Class frmContactPro
             Keyword_Command_Select_Logic_Select()
         ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Select Result - By Note" Then
             Keyword_Command_SelectByNote_Logic_Select()
+        ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Select Result - By Status" Then
+            Keyword_Command_SelectByStatus_Logic_Select()
         ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Send Result To Output - Add" Or _
         Keyword_Command_Interface_cmbCommandKeywordCommand_Get() = "Send Result To Output - New" Then
             Keyword_Command_SendToOutput_Logic_Start()
