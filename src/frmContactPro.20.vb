@@ -367,9 +367,9 @@ Partial Public Class frmContactPro
 
     Public Sub OutputInputImport_Process_GetInput()
         modCommon.Array_Clear(asInput)
-        ' Only the carriage return of vbCrLf acts as the separator, so every item after the first
-        ' keeps a leading line feed. The Trim here applies to the whole text, not to each item.
-        asInput = Keyword_Keyword_Interface_txtUrl_Get.Trim.Split(vbCrLf)
+        ' Lines end in vbCrLf, or in vbLf where the text box joins typed lines with it. The Trim
+        ' here applies to the whole text, not to each item.
+        asInput = Keyword_Keyword_Interface_txtUrl_Get.Trim.Split({vbCrLf, vbLf}, StringSplitOptions.None)
     End Sub
 
     Public Sub OutputInputImport_Process_GetInputFromResearch()
@@ -514,7 +514,7 @@ Partial Public Class frmContactPro
         ' List" command, and only for keywords not already present.
         For l As Int32 = 0 To asInput.Count - 1
             If OutputInput_Interface_cmbCommandOutput_Get() = "Import To Keyword List" Then
-                If Not Keyword_Keyword_Helper_IsKeywordAvailable(asInput(l)) Then
+                If Not Keyword_Keyword_Helper_IsKeywordAvailable2(iTargetKeywordListId, asInput(l)) Then
                     ' Apostrophes are doubled so a keyword containing one does not end the SQL
                     ' literal.
                     sSql = "INSERT INTO tblKeyword(iCategoryId,iKeywordListId,sKeyword) VALUES(" & iTargetCategoryId & "," & iTargetKeywordListId & ",'" & Replace(asInput(l), "'", "''") & "')"
