@@ -193,4 +193,14 @@ Public Class KeywordTests
                      Assert.Equal("Cheap Pizza,pizza near me,thin crust", Shown(m, True))
                  End Sub, sLists & "; INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, 1, 'thin crust'); INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, 1, 'Cheap Pizza')")
     End Sub
+
+    ' The list's name is the query; each suggestion the stand-in computes from its sites is added.
+    <Fact>
+    Public Sub GetGoogleSuggestAddsTheSuggestions()
+        WithMain(Sub(m, a)
+                     m.cmbKeywordList.SelectedItem = "Fresh"
+                     Go(m.cmbCommandKeywordCommand, "Get Google Suggest", m.btnGoKeywordCommand)
+                     Assert.Equal("fresh,fresh bread", Shown(m, True))
+                 End Sub, sLists & "; INSERT INTO tblKeywordList(iCategoryId, sKeywordListName) VALUES(1, 'Fresh')")
+    End Sub
 End Class
