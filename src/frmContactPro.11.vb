@@ -158,7 +158,7 @@ Partial Public Class frmContactPro
         ElseIf Contact_List_Interface_CmbCommandContactList_Get() = "Clear" Then
             Contact_List_Logic_Clear()
         ElseIf Contact_List_Interface_CmbCommandContactList_Get() = "Refresh" Then
-            Contact_List_Logic_Clear()
+            Contact_List_Logic_Refresh()
         End If
     End Sub
 
@@ -173,7 +173,7 @@ Partial Public Class frmContactPro
             Contact_List_Process_Add()
             iCurContactListId = Contact_List_Helper_GetContactListId(Contact_List_Interface_cmbContactListName_Get)
             Contact_List_Process_Fill()
-
+            Contact_List_Interface_cmbContactListName_FillOption()
             OutputInputImport_Process_PopulateOption()
         End If
 
@@ -208,7 +208,8 @@ Partial Public Class frmContactPro
         End If
     End Sub
     Public Sub Contact_List_Logic_Clear()
-
+        Contact_List_Process_Clear()
+        Contact_List_Interface_cmbContactListName_FillOption()
     End Sub
     Public Sub Contact_List_Logic_Refresh()
         iCurContactListId = Contact_List_Helper_GetContactListId(Contact_List_Interface_cmbContactListName_Get)
@@ -438,7 +439,7 @@ Partial Public Class frmContactPro
     End Function
 
     '--------------------- btn go -------------
-    Private Sub btnGoContactContact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnGoContactContact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGoContactContact.Click
         If Contact_Contact_Interface_cmbCommandContactContact_Get() = "" Then
             MsgBox("Empty Command")
         Else
@@ -476,12 +477,12 @@ Partial Public Class frmContactPro
         dgContact.FirstDisplayedScrollingRowIndex = dgContact.CurrentRow.Index
     End Sub
 
-    Private Sub dgContact_DoubleClick1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgContact_DoubleClick1(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgContact.DoubleClick
         ' A row with no URL opens nothing.
         If IsDBNull(dgContact.CurrentRow.Cells("sUrl").Value) Then Exit Sub
         Contact_Contact_Process_Go(dgContact.CurrentRow.Cells("sUrl").Value)
     End Sub
-    Private Sub dgContact_Click2(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgContact_Click2(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgContact.Click
         If dgContact.CurrentCell.ColumnIndex = 3 Then
 
         End If
@@ -503,6 +504,7 @@ Partial Public Class frmContactPro
         System.Diagnostics.Process.Start("http://" & sUrl)
     End Sub
     Public Sub Contact_Contact_Logic_Add()
+        If Not Contact_Contact_Helper_IsValid() Then Exit Sub
         ' With account type "Trial-Off", an add goes ahead only if the admin-mode keyword check
         ' passes.
         If sAccountType = "Trial-Off" Then
@@ -557,9 +559,9 @@ Partial Public Class frmContactPro
     Public Sub Contact_Contact_Logic_Delete()
 
         If Contact_Contact_Interface_cmbCommandContactContact_Get() = "Delete Result - Selected" Then
-
+            Contact_Contact_Edit_Process_Delete("Selected")
         ElseIf Contact_Contact_Interface_cmbCommandContactContact_Get() = "Delete Result - All" Then
-
+            Contact_Contact_Edit_Process_Delete("All")
         End If
         Contact_List_Process_Fill()
         If dgContact.Rows.Count > iCurRowUrl Then
@@ -572,6 +574,7 @@ Partial Public Class frmContactPro
     End Sub
 
     Public Sub Contact_Contact_Logic_DeleteAccepted()
+        Contact_Contact_Edit_Process_DeleteStatus("Accepted")
         Contact_List_Process_Fill()
         If dgContact.Rows.Count > iCurRowUrl Then
             dgContact.Rows(iCurRowUrl).Selected = True
@@ -581,6 +584,7 @@ Partial Public Class frmContactPro
         Contact_Contact_Interface_dgContact_FillFromGrid()
     End Sub
     Public Sub Contact_Contact_Logic_DeleteRejected()
+        Contact_Contact_Edit_Process_DeleteStatus("Rejected")
         Contact_List_Process_Fill()
         If dgContact.Rows.Count > iCurRowUrl Then
             dgContact.Rows(iCurRowUrl).Selected = True
@@ -590,6 +594,7 @@ Partial Public Class frmContactPro
         Contact_Contact_Interface_dgContact_FillFromGrid()
     End Sub
     Public Sub Contact_Contact_Logic_DeleteEmpty()
+        Contact_Contact_Edit_Process_DeleteEmpty()
         Contact_List_Process_Fill()
         If dgContact.Rows.Count > iCurRowUrl Then
             dgContact.Rows(iCurRowUrl).Selected = True
@@ -641,6 +646,17 @@ Partial Public Class frmContactPro
         Db_Data_Execute("Delete", sSql)
     End Sub
     ''' <summary>
+    ''' Deletes the contacts of the current list that hold this status, e.g. "Accepted".
+    ''' </summary>
+    Public Sub Contact_Contact_Edit_Process_DeleteStatus(ByVal sStatus As String)
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iCurContactListId)
+        cmCategory.Parameters.AddWithValue("?", sStatus)
+        sSql = "DELETE FROM tblContact WHERE iContactListId = ? AND sUsedStatus = ?"
+        Db_Data_Execute("Delete", sSql)
+        cmCategory.Parameters.Clear()
+    End Sub
+    ''' <summary>
     ''' Rewrites the grid's current row by its iContactId, so a current row must exist.
     ''' </summary>
     Public Sub Contact_Contact_Edit_Process_Update()
@@ -656,7 +672,7 @@ Partial Public Class frmContactPro
     ''' </summary>
     Public Sub Contact_Contact_Process_Fill()
 
-        Contact_Contact_Data_Open()
+        Contact_Command_Data_Open()
         Contact_Contact_Interface_dgContact_Fill()
         Contact_Contact_RecordCount_lblRecordCountContact_Command_Fill()
     End Sub

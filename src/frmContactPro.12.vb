@@ -240,16 +240,17 @@ Partial Public Class frmContactPro
                 MsgBox("Empty Command")
             Case "Get Alexa"
                 Contact_Command_GetAlexa_Logic_Start()
-            Case "Move Result - Selected", "Move - Alexa - -1", "Move - Alexa - >=", "Move - Alexa - <="
-                Contact_Command_Move_Logic_Move()
+            Case "Move - Alexa - -1", "Move - Alexa - >=", "Move - Alexa - <="
+                Contact_Command_Move_Logic_Start()
             Case "Navigate - Base Url", "Navigate - Url"
+                Contact_Command_OpenUrlInBrowser_Logic_OpenUrlInBrowser()
             Case "Others - Reduce Selected To Root Url"
                 Contact_Command_GetRootUrl_Logic_Do()
             Case "Select"
                 Contact_Command_Select_Logic_Select()
             Case "Send Result To Output - New", "Send Result To Output - Add"
                 Contact_Command_Output_Logic_Output()
-            Case "Open In Browser - Url", "Open In Browser - Base Then"
+            Case "Open In Browser - Url", "Open In Browser - Base"
                 Contact_Command_View_Logic_View()
             Case "Order - Alexa - Asc", "Order - Alexa - Desc", "Order - Alphabet - Asc", "Order - Alphabet - Desc", "Filter", "Filter Result - Not In Url"
                 Contact_Command_Order_Logic_Order()

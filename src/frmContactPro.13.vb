@@ -232,11 +232,11 @@ Partial Public Class frmContactPro
         If Not Contact_Command_OpenUrlInBrowser_Helper_IsValid() Then Exit Sub
 
         Dim sUrl As String
-        ' "Base Url" passes the stored value whole. "Url" keeps only the part before the first
+        ' "Url" passes the stored value whole. "Base Url" keeps only the part before the first
         ' slash, e.g. "site.com/a/b" becomes "site.com".
-        If Contact_Command_Interface_cmbCommandContactCommand_Get() = "OpenUrlInBrowser - Base Url" Then
+        If Contact_Command_Interface_cmbCommandContactCommand_Get() = "Navigate - Url" Then
             sUrl = dgContact.CurrentRow.Cells("sUrl").Value
-        ElseIf Contact_Command_Interface_cmbCommandContactCommand_Get() = "OpenUrlInBrowser - Url" Then
+        ElseIf Contact_Command_Interface_cmbCommandContactCommand_Get() = "Navigate - Base Url" Then
             sUrl = dgContact.CurrentRow.Cells("sUrl").Value.Split("/")(0)
         End If
 
@@ -270,7 +270,7 @@ Partial Public Class frmContactPro
 
     End Function
 
-    Private Sub wbContact_Command_GetAlexa_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
+    Private Sub wbContact_Command_GetAlexa_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles wbUrl.DocumentCompleted
 
         ' DocumentCompleted can fire more than once per navigation, so only the fully loaded state
         ' advances the chain.
@@ -562,7 +562,7 @@ Partial Public Class frmContactPro
                  & ",'" & Convert.ToString(dgContact.Rows(i).Cells("sUrl").Value).Replace("'", "''") _
                  & "','" & Convert.ToString(dgContact.Rows(i).Cells("sKeyword").Value).Replace("'", "''") _
                  & "','" & Convert.ToString(dgContact.Rows(i).Cells("sSearchEngine").Value).Replace("'", "''") _
-                 & "'," & dgContact.Rows(i).Cells("iPage").Value _
+                 & "'," & If(IsDBNull(dgContact.Rows(i).Cells("iPage").Value), "NULL", dgContact.Rows(i).Cells("iPage").Value) _
                  & ",'" & Convert.ToString(dgContact.Rows(i).Cells("sNote").Value).Replace("'", "''") _
                  & "'," & iAlexa _
                  & ",#" & dAlexaUpdated & "#" _

@@ -29,14 +29,14 @@ Partial Public Class frmContactPro
             sUrl = dgContact.CurrentRow.Cells("sUrl").Value
         ElseIf Contact_Command_Interface_cmbCommandContactCommand_Get() = "Open In Browser - Base" Then
             Dim sBaseUrl As String = Helper_Url_GetBaseUrl(dgContact.CurrentRow.Cells("sUrl").Value)
-            sUrl = "http://www." & sBaseUrl
+            sUrl = "www." & sBaseUrl
         End If
         FindContact_View_Process_Navigate(sUrl)
     End Sub
     ''' <summary>
     ''' Any click records the row index, but only a click in column 3 toggles selection.
     ''' </summary>
-    Private Sub dgContact_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgContact_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgContact.CellContentClick
         iCurRowUrl = dgContact.CurrentRow.Index
         If dgContact.CurrentCell.ColumnIndex = 3 Then
             Url_Selected_Process_UpdateSelected()

@@ -70,7 +70,7 @@ Partial Public Class frmContactPro
     Public Sub Contact_FormInfo_Process_GoToSubmitCommentById(ByVal iId As Long)
         iCurIndexFormInfo = 0
         For iCount As Integer = 0 To dtFormInfo.Rows.Count - 1   'Browse
-            If dtFormInfo.Rows(iCount)("iFindContactFormId") = iId Then
+            If dtFormInfo.Rows(iCount)("iContactFormId") = iId Then
                 iCurIndexFormInfo = iCount
                 Exit For
             End If
@@ -259,7 +259,7 @@ Partial Public Class frmContactPro
         Comment_Logic_UpdateStatus()
     End Sub
     Public Sub Comment_Logic_UpdateStatus()
-        iLastSubmitCommentId = dtFormInfo.Rows(iCurIndexFormInfo)("iFindContactFormId")
+        iLastSubmitCommentId = dtFormInfo.Rows(iCurIndexFormInfo)("iContactFormId")
         Contact_FormInfo_Edit_Logic_Update()
         Contact_FormInfo_Process_Fill()
     End Sub
@@ -289,7 +289,10 @@ Partial Public Class frmContactPro
         Contact_FormInfo_Process_Fill()
     End Sub
     Public Sub Contact_FormInfo_Edit_Logic_Clear()
-
+        Contact_FormInfo_Interface_cmbUrlFormInfo_Fill("")
+        Contact_FormInfo_Interface_cmbStatusFormInfo_Fill("")
+        Contact_FormInfo_Interface_cmbSubmitTypeFormInfo_Fill("")
+        Contact_FormInfo_Interface_cmbSubmitValue_Fill("")
     End Sub
     Public Sub Contact_FormInfo_Edit_Logic_Refresh()
 
@@ -305,10 +308,13 @@ Partial Public Class frmContactPro
     Public Sub Contact_FormInfo_Edit_Process_Add()
         Dim sCmd As String
 
-        sCmd = "INSERT INTO tblContactForm(sUsedStatus,sUrl, sSubmitFormType, sSubmitValue)" _
-            & " VALUES('" & Replace(Contact_FormInfo_Interface_cmbStatusFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbUrlFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbSubmitTypeFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbSubmitValue_Get(), "'", "''") & "')"
+        sCmd = "INSERT INTO tblContactForm(iContactListId,sUsedStatus,sUrl, sSubmitFormType, sSubmitValue)" _
+            & " VALUES(?,'" & Replace(Contact_FormInfo_Interface_cmbStatusFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbUrlFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbSubmitTypeFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbSubmitValue_Get(), "'", "''") & "')"
         MsgBox(sCmd)
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iCurContactListId)
         Db_Data_Execute("Insert", sCmd)
+        cmCategory.Parameters.Clear()
     End Sub
     Public Sub Contact_FormInfo_Edit_Process_Update()
         Dim sCmd As String
@@ -334,19 +340,19 @@ Partial Public Class frmContactPro
 
         sCmd = "UPDATE tblContactForm" _
             & " SET sUrl = '" & Replace(Contact_FormInfo_Interface_cmbUrlFormInfo_Get(), "'", "''") & "',sSubmitFormType = '" & Replace(Contact_FormInfo_Interface_cmbSubmitTypeFormInfo_Get(), "'", "''") & "',sSubmitValue = '" & Replace(Contact_FormInfo_Interface_cmbSubmitValue_Get(), "'", "''") & "'," & sFieldUsedStatus & " = '" & Replace(sValue, "'", "''") & "', " & sFieldDateUsedStatus & " = #" & Now.Date.ToString & "#" _
-            & " WHERE iFindContactFormId = " & iCurContactFormId
+            & " WHERE iContactFormId = " & iCurContactFormId
         Db_Data_Execute("Update", sCmd)
 
 
         Dim dtFormData As New DataTable
-        sCmd = "SELECT oStartDate FROM tblContactForm WHERE iFindContactFormId = " & iCurContactFormId
-        mDb.Db_Data_Execute2("Update", sCmd, dtFormData)
+        sCmd = "SELECT oStartDate FROM tblContactForm WHERE iContactFormId = " & iCurContactFormId
+        mDb.Db_Data_Execute2("Select", sCmd, dtFormData)
 
         If dtFormData.Rows.Count > 0 Then
             If IsDBNull(dtFormData.Rows(0)("oStartDate")) Then
                 sCmd = "UPDATE tblContactForm" _
                     & " SET oStartDate = #" & Now.Date.ToString & "#" _
-                    & " WHERE iFindContactFormId = " & iCurContactFormId
+                    & " WHERE iContactFormId = " & iCurContactFormId
 
                 Db_Data_Execute("Update", sCmd)
             End If
@@ -373,7 +379,7 @@ Partial Public Class frmContactPro
             sValue = Contact_FormInfo_Interface_cmbStatusFormInfo_Get()
         ElseIf sSourceUpdateStatus = "Test" Then
         End If
-        sSql = "UPDATE tblContactForm SET sUsedStatus = '" & Replace(sValue, "'", "''") & "', oTestDate = #" & Now.Date.ToString & "# WHERE iFindContactFormId = " & iCurContactFormId
+        sSql = "UPDATE tblContactForm SET sUsedStatus = '" & Replace(sValue, "'", "''") & "', oTestDate = #" & Now.Date.ToString & "# WHERE iContactFormId = " & iCurContactFormId
         Db_Data_Execute("Update", sSql)
     End Sub
     Public Sub Contact_FormInfo_Process_UpdateStatusOnline()
@@ -428,7 +434,7 @@ Partial Public Class frmContactPro
 #End Region
 #Region "FormInfo Field - Events"
     Private Sub dgFieldFormInfo_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgFieldFormInfo.CellContentClick
-        iCurContactFormIdField = dgFieldFormInfo.CurrentRow.Cells("iFieldId").Value
+        iCurContactFormIdField = dgFieldFormInfo.CurrentRow.Cells("iContactFormFieldId").Value
         Contact_FormInfo_Fields_Interface_dgFieldsFormInfo_FillFromGrid()
     End Sub
 #End Region
