@@ -272,4 +272,46 @@ Public Class ContactTests
                   End Using
               End Sub)
     End Sub
+
+    ' Get Alexa ranks each contact of the list from the stand-in's data, one page after another;
+    ' a site with no rank keeps the one it had.
+    <Fact>
+    Public Sub GetAlexaRanksEveryContactOfTheList()
+        RunUi(Sub()
+                  Using oAnswer As New MessageBoxAnswerer
+                      Dim m = StartMain("1, 'harbourplumbing.example', '', -1, 0", "1, 'citybakery.example', '', -1, 0", "1, 'nosuch.example', '', 9, 0")
+                      m.cmbContactListName.SelectedItem = "Leads"
+                      Go(m.cmbCommandContactCommand, "Get Alexa", m.btnGoContactCommand)
+                      Assert.True(WaitFor(Function() oAnswer.Messages.Contains("Done")))
+                      Assert.Equal("citybakery.example 5,harbourplumbing.example 1,nosuch.example 9", String.Join(",", Sql("SELECT sUrl || ' ' || iAlexa FROM tblContact ORDER BY sUrl").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+                  End Using
+              End Sub)
+    End Sub
+
+    ' The chosen contact's address, or its site's, goes to the default browser (stubs/bin/xdg-open
+    ' records it in ~/xdg-open.log).
+    <Theory>
+    <InlineData("Navigate - Url", "http://www.beta.com/contact/us")>
+    <InlineData("Navigate - Base Url", "http://www.beta.com")>
+    <InlineData("Open In Browser - Url", "http://www.beta.com/contact/us")>
+    <InlineData("Open In Browser - Base", "http://www.beta.com")>
+    <InlineData("Double Click", "http://www.beta.com/contact/us")>
+    Public Sub UrlCommandsOpenTheContactInTheBrowser(ByVal sCommand As String, ByVal sOpened As String)
+        Dim sLog As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "xdg-open.log")
+        IO.File.Delete(sLog)
+        RunUi(Sub()
+                  Using oAnswer As New MessageBoxAnswerer
+                      Dim m = StartMain("1, 'www.beta.com/contact/us', '', 0, 0")
+                      m.cmbContactListName.SelectedItem = "Leads"
+                      ClickCell(m.dgContact, 0, "sUrl")
+                      If sCommand = "Double Click" Then
+                          GetType(DataGridView).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.dgContact, {EventArgs.Empty})
+                      Else
+                          Go(m.cmbCommandContactCommand, sCommand, m.btnGoContactCommand)
+                      End If
+                  End Using
+              End Sub)
+        Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllText(sLog).Trim().Length > 0))
+        Assert.Equal(sOpened, IO.File.ReadAllText(sLog).Trim())
+    End Sub
 End Class
