@@ -566,7 +566,7 @@ Partial Public Class frmContactPro
         ElseIf MessageList_Interface_CmbCommandMessageList_Get() = "Clear" Then
             MessageList_Logic_Clear()
         ElseIf MessageList_Interface_CmbCommandMessageList_Get() = "Refresh" Then
-            MessageList_Logic_Clear()
+            MessageList_Logic_Refresh()
         End If
     End Sub
 
@@ -590,10 +590,7 @@ Partial Public Class frmContactPro
         MessageList_Interface_cmbMessageList_FillOption()
     End Sub
     Public Sub MessageList_Logic_Delete()
-        ' This local shadows the field of the same name, so the form's current category id is not
-        ' changed here.
-        Dim iCurCategoryId As Int64
-        iCurCategoryId = MessageList_Helper_GetMessageListId(MessageList_Interface_cmbMessageList_Get())
+        iCurMessageListId = MessageList_Helper_GetMessageListId(MessageList_Interface_cmbMessageList_Get())
         If MsgBox("Are You Sure ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         MessageList_Process_Delete()
         MessageList_Process_Clear()
@@ -610,10 +607,11 @@ Partial Public Class frmContactPro
         MessageList_Process_Fill()
     End Sub
     Public Sub MessageList_Logic_Clear()
+        MessageList_Process_Clear()
     End Sub
     Public Sub MessageList_Logic_Refresh()
         iCurMessageListId = MessageList_Helper_GetMessageListId(MessageList_Interface_cmbMessageList_Get())
-        Contact_List_Process_Fill()
+        MessageList_Process_Fill()
     End Sub
 
     Public Sub MessageList_Logic_Set()

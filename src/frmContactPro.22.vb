@@ -653,7 +653,7 @@ Partial Public Class frmContactPro
     ' Ex:
     '
     '-----------------------------------------------------------------------------
-    Private Sub btnTitle_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnTitle_Click(sender As System.Object, e As System.EventArgs) Handles btnTitle.Click
         ' Save runs before Update, but Update reads txtTitle rather than the stored value, so the
         ' window caption changes even when no row was saved.
         Setting_General_Title_Process_Save()
@@ -751,7 +751,7 @@ Partial Public Class frmContactPro
     '   
     '
     '-----------------------------------------------------------------------------
-    Private Sub dgSettingOption_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub dgSettingOption_Click(sender As System.Object, e As System.EventArgs) Handles dgSettingOption.Click
 
         ' Exclude
         If SettingList_Interface_cmbSettingList_Get() = "Exclude" Then
@@ -769,7 +769,7 @@ Partial Public Class frmContactPro
     '   
     '
     '-----------------------------------------------------------------------------
-    Private Sub chkOnSettingList_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkOnSettingList_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkOnSettingList.CheckedChanged
 
         If SettingList_Interface_cmbSettingList_Get() = "Exclude" Then
             ' Only the Exclude list reacts to the check box; under Report a change is ignored.
@@ -785,7 +785,7 @@ Partial Public Class frmContactPro
     '   
     '
     '-----------------------------------------------------------------------------
-    Private Sub cmbSettingList_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cmbSettingList_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbSettingList.SelectedIndexChanged
         ' All option labels, combo boxes and the check box are hidden first, so only the controls
         ' the chosen list's SetUp turns back on stay visible.
         Call SettingList_Process_Reset()
@@ -806,7 +806,7 @@ Partial Public Class frmContactPro
     '   
     '
     '-----------------------------------------------------------------------------
-    Private Sub btnSettingOptionGo_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnSettingOptionGo_Click(sender As System.Object, e As System.EventArgs) Handles btnSettingOptionGo.Click
 
         ' Exclude
         If SettingList_Interface_cmbSettingList_Get() = "Exclude" Then
@@ -842,6 +842,7 @@ Partial Public Class frmContactPro
 
         Call SettingOption_Exclude_Process_Init()
         Call SettingList_Exclude_Process_Fill()
+        Call SettingOption_Report_Data_Open()
     End Sub
     '-----------------------------------------------------------------------------
     ' Name:

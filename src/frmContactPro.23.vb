@@ -32,9 +32,7 @@ Partial Public Class frmContactPro
         ElseIf SettingList_Interface_cmbSettingOption_Get() = "Delete" Then
             SettingOption_Exclude_Process_Delete()
         ElseIf SettingList_Interface_cmbSettingOption_Get() = "Clear" Then
-            ' "Clear" runs the same delete as "Delete", so it removes the row selected in the
-            ' grid.
-            SettingOption_Exclude_Process_Delete()
+            SettingOption_Exclude_Process_Clear()
         End If
 
         'Fill Value Again After Save
@@ -256,9 +254,7 @@ Partial Public Class frmContactPro
         ElseIf SettingList_Interface_cmbSettingOption_Get() = "Delete" Then
             SettingOption_Report_Process_Delete()
         ElseIf SettingList_Interface_cmbSettingOption_Get() = "Clear" Then
-            ' "Clear" runs the same delete as "Delete", so it removes the report layout selected
-            ' in the grid.
-            SettingOption_Report_Process_Delete()
+            SettingOption_Report_Process_Clear()
         End If
 
         'Fill Value Again After Save
@@ -599,7 +595,7 @@ Partial Public Class frmContactPro
 
     End Sub
 
-    Private Sub lnklblAsk_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnklblAsk_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnklblAsk.LinkClicked
 
         System.Diagnostics.Process.Start("http://vendor.example/Redir/Keyword-Manager-Ask_Question")
 
@@ -611,7 +607,7 @@ Partial Public Class frmContactPro
 
     End Sub
 
-    Private Sub lnklblTutorial_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnklblTutorial_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnklblTutorial.LinkClicked
 
         System.Diagnostics.Process.Start("http://vendor.example/Redir/Keyword-Manager-How_To_Use")
 
@@ -807,7 +803,7 @@ Partial Public Class frmContactPro
 
 
     'LoginAutomatically
-    Private Sub chkLoginAutomatically_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkLoginAutomatically_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLoginAutomatically.CheckedChanged
 
 
         'Call
