@@ -1,8 +1,8 @@
 Imports WindowsApplication1
 
 ' G1 message lists, T1 title, T2 settings lists (Exclude, Report with Import Keyword), T3 / L4
-' log in automatically and data globally unique: run from the main window after login. (A1's
-' links wait for Process.Start(url) to reach stubs/bin/xdg-open under Mono, issue 5.)
+' log in automatically and data globally unique, A1 links and ad: run from the main window after
+' login.
 Public Class SettingTests
 
     ' Logs in (remembered) and shows the Setting tab with the given page of its own tabs.
@@ -212,5 +212,34 @@ Public Class SettingTests
                       Assert.Equal(bOn, WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing, 3))
                   End Using
               End Sub)
+    End Sub
+
+    ' A1: a Trial-Off account gets the help links, which open their pages in the default browser
+    ' (stubs/bin/xdg-open records them); the ad panel shows the page the ad service names.
+    <Fact>
+    Public Sub HelpLinksOpenTheirPagesAndTheAdShows()
+        Dim sLog As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "xdg-open.log")
+        IO.File.Delete(sLog)
+        FreshInstall()
+        UseWebStandIn()
+        RunUi(Sub()
+                  Using oAnswer As New MessageBoxAnswerer
+                      Dim f As New frmLogin
+                      f.Show()
+                      f.txtUserName.Text = "demooff"
+                      f.txtPassword.Text = "demo123"
+                      f.btnLogin.PerformClick()
+                      Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
+                      Dim m = OpenForm(Of frmContactPro)()
+                      Assert.True(WaitFor(Function() m.wbAd.ReadyState = WebBrowserReadyState.Complete))
+                      Assert.Equal("Keyword Manager", m.wbAd.Document.Title)
+                      For Each oLink In {m.lnklblTutorial, m.lnklblAsk}
+                          Assert.True(oLink.Visible)
+                          GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oLink, {New LinkLabelLinkClickedEventArgs(oLink.Links(0))})
+                      Next
+                  End Using
+              End Sub)
+        Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllLines(sLog).Length = 2))
+        Assert.Equal({"http://vendor.example/Redir/Keyword-Manager-How_To_Use", "http://vendor.example/Redir/Keyword-Manager-Ask_Question"}, IO.File.ReadAllLines(sLog))
     End Sub
 End Class
