@@ -287,8 +287,8 @@ Partial Public Class frmContactPro
                 sFieldValue = ""
                 sFieldValue = FillForm_Command_Test_Process_GetFieldValue(sFieldAlias)
 
-                If sField = "[message]" Then
-                    sFieldAlias = sFieldAlias & vbNewLine & vbNewLine & App_Account_Helper_GetPoweredBy()
+                If sFieldAlias = "[message]" Then
+                    sFieldValue = sFieldValue & vbNewLine & vbNewLine & App_Account_Helper_GetPoweredBy()
                 End If
 
                 ' The "[click]" alias clicks the element instead of setting its value, for
@@ -322,7 +322,7 @@ Partial Public Class frmContactPro
         sTestPhaseFillForm = "Confirm"
 
 
-        If sCurSubmitFormType = "By Form Name" Then
+        If sCurSubmitFormType = "By Form Name" Or sCurSubmitFormType = "Submit By Form - Name" Then
 
             If IsNothing(wbFillForm.Document.Forms.Item(sCurSubmitFormValue)) = False Then
                 wbFillForm.Document.Forms.Item(sCurSubmitFormValue).InvokeMember("submit")
@@ -333,7 +333,7 @@ Partial Public Class frmContactPro
             End If
 
 
-        ElseIf sCurSubmitFormType = "By First Form " Or sCurSubmitFormType = "By Form First" Then
+        ElseIf sCurSubmitFormType = "By First Form " Or sCurSubmitFormType = "By Form First" Or sCurSubmitFormType = "Submit By Form - First" Then
 
 
             If IsNothing(wbFillForm.Document.Forms.Item(0)) = False Then
@@ -345,7 +345,7 @@ Partial Public Class frmContactPro
             End If
 
 
-        ElseIf sCurSubmitFormType = "By Form Action" Then
+        ElseIf sCurSubmitFormType = "By Form Action" Or sCurSubmitFormType = "Submit By Form - Action" Then
             ' Only the first form whose action contains the value, ignoring case, is submitted.
             ' For example, "contact" matches an action of "/Contact-Us.php".
             For i = 0 To wbFillForm.Document.Forms.Count - 1
@@ -359,7 +359,7 @@ Partial Public Class frmContactPro
 
             FillForm_Command_Interface_lblStatusFillForm_Fill(" Form Action Not Found")
 
-        ElseIf sCurSubmitFormType = "By Submit Button Name" Then
+        ElseIf sCurSubmitFormType = "By Submit Button Name" Or sCurSubmitFormType = "Submit By Button - Name" Then
             ' Every input whose value attribute contains the text, ignoring case, is clicked, not
             ' only the first. For example, "Send" matches both "Send" and "Send Message".
             Dim IsFound As Boolean = False
@@ -903,20 +903,156 @@ Partial Public Class frmContactPro
         Throw New NotImplementedException("Issue 8: Schedule_Submit_PageTimeLimit_Process_Start")
     End Sub
 
+    ' The picked field is stored for the current form through the form info's field add, which
+    ' updates a field name already mapped and refreshes the field list.
     Sub FillForm_ContextMenu_Logic_Add()
-        Throw New NotImplementedException("Issue 7: FillForm_ContextMenu_Logic_Add")
+        FormInfo_Interface_cmbFieldNameFormInfo_Fill(FillForm_ContextMenu_Helper_GetFieldName())
+        FormInfo_Interface_cmbFieldValueFormInfo_Fill(sFieldValueContextMenu)
+        Contact_FormInfo_Fields_Edit_Logic_Add()
     End Sub
 
+    Function FillForm_ContextMenu_Helper_GetFieldName() As String
+        If sModeContextMenu = "By Id" Then
+            Return wbFillForm.Document.ActiveElement.Id
+        End If
+        Return wbFillForm.Document.ActiveElement.Name
+    End Function
+
     Sub FillForm_Logic_GoToContactListTab()
-        Throw New NotImplementedException("Issue 7: FillForm_Logic_GoToContactListTab")
+        tabApp.SelectTab("tabContactList")
+        tabContact.SelectTab("tabList")
     End Sub
 
     Sub FillForm_Logic_GoToFormTab()
-        Throw New NotImplementedException("Issue 7: FillForm_Logic_GoToFormTab")
+        tabApp.SelectTab("tabContactList")
+        tabContact.SelectTab("tabFormInfo")
     End Sub
 
     Sub FillForm_Logic_OpenUrlInBrowser()
-        Throw New NotImplementedException("Issue 7: FillForm_Logic_OpenUrlInBrowser")
+        FillForm_Process_OpenUrlInBrowser()
+    End Sub
+
+    Private Sub btnMoveNextFillForm_Click(sender As System.Object, e As System.EventArgs) Handles btnMoveNextFillForm.Click
+        Contact_FormInfo_Logic_MoveNext()
+    End Sub
+
+    Private Sub btnMovePreviousFillForm_Click(sender As System.Object, e As System.EventArgs) Handles btnMovePreviousFillForm.Click
+        Contact_FormInfo_Logic_MovePrevious()
+    End Sub
+
+    Private Sub AddCityToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddCityToolStripMenuItem.Click
+        sModeContextMenu = "By Name"
+        sFieldValueContextMenu = "[city]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddMessageToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddMessageToolStripMenuItem.Click
+        sModeContextMenu = "By Name"
+        sFieldValueContextMenu = "[message]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub HToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles HToolStripMenuItem.Click
+        sModeContextMenu = "By Name"
+        sFieldValueContextMenu = "H"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddNameByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddNameByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[name]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddLastNameByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddLastNameByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[last_name]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddCompanyByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddCompanyByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[company]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddPhoneByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddPhoneByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[phone]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddEmailByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddEmailByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[email]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddAddressByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddAddressByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[address]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddCityByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddCityByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[city]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddZipByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddZipByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[zip]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddStateByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddStateByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[state]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddCountryByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddCountryByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[country]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddSubjectByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddSubjectByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[subject]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddUrlByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddUrlByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[url]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddMessageByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddMessageByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[message]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    ' Radio buttons and buttons are clicked rather than given a value.
+    Private Sub AddRadioByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddRadioByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[click]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddButtonByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddButtonByIdToolStripMenuItem.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "[click]"
+        FillForm_ContextMenu_Logic_Add()
+    End Sub
+
+    Private Sub AddNoByIdToolStripMenuItem1ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles AddNoByIdToolStripMenuItem1ToolStripMenuItem1.Click
+        sModeContextMenu = "By Id"
+        sFieldValueContextMenu = "No"
+        FillForm_ContextMenu_Logic_Add()
     End Sub
 
 End Class
