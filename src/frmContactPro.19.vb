@@ -8,6 +8,7 @@ Partial Public Class frmContactPro
     Private sModeContextMenu As String, sFieldValueContextMenu As String
     Private sPhaseSchedule As String, sTestStatusSchedule As String
     Private iOnSchedule As Long, iIntervalSchedule As Long, iContactListIdSchedule As Long
+    Private iCycleSchedule As Long, iTotalSubmitSchedule As Long
 
     ''' <summary>
     ''' Fill sets the combo text rather than selecting an item, so "By Submit Button Name" shows as
@@ -267,6 +268,12 @@ Partial Public Class frmContactPro
     End Sub
 
     Sub FillForm_Command_Test_Process_FillForm()
+        FillForm_Process_FillForm(wbFillForm, dtFormField)
+    End Sub
+
+    ' Fills the page of the given browser, the fill form's or the schedule's, from its form's field
+    ' rows.
+    Sub FillForm_Process_FillForm(ByVal wbFillForm As WebBrowser, ByVal dtFormField As DataTable)
 
         Dim ltNotFoundCount As Long
         Dim sField, sFieldAlias As String
@@ -320,12 +327,19 @@ Partial Public Class frmContactPro
         ' handled as confirmation. If the account limit is reached, the method exits first and
         ' leaves the phase as it was.
         sTestPhaseFillForm = "Confirm"
+        FillForm_Process_SubmitForm(wbFillForm, sCurSubmitFormType, sCurSubmitFormValue)
+    End Sub
+
+    ' Submits the page of the given browser, the fill form's or the schedule's, as the form's submit
+    ' type and value say. False when there was nothing to submit.
+    Function FillForm_Process_SubmitForm(ByVal wbFillForm As WebBrowser, ByVal sCurSubmitFormType As String, ByVal sCurSubmitFormValue As String) As Boolean
 
 
         If sCurSubmitFormType = "By Form Name" Then
 
             If IsNothing(wbFillForm.Document.Forms.Item(sCurSubmitFormValue)) = False Then
                 wbFillForm.Document.Forms.Item(sCurSubmitFormValue).InvokeMember("submit")
+                Return True
 
             Else
                 FillForm_Command_Interface_lblStatusFillForm_Fill(" Form Name Not Found")
@@ -338,6 +352,7 @@ Partial Public Class frmContactPro
 
             If IsNothing(wbFillForm.Document.Forms.Item(0)) = False Then
                 wbFillForm.Document.Forms.Item(0).InvokeMember("submit")
+                Return True
 
             Else
                 FillForm_Command_Interface_lblStatusFillForm_Fill(" First Form Not Found")
@@ -352,7 +367,7 @@ Partial Public Class frmContactPro
 
                 If wbFillForm.Document.Forms.Item(i).GetAttribute("action").ToLower.Contains(sCurSubmitFormValue.ToLower) Then
                     wbFillForm.Document.Forms.Item(i).InvokeMember("submit")
-                    Exit Sub
+                    Return True
                 End If
 
             Next
@@ -374,6 +389,7 @@ Partial Public Class frmContactPro
             Next
 
             If IsFound = True Then
+                Return True
             Else
                 FillForm_Command_Interface_lblStatusFillForm_Fill("Submit Button Name Not Found")
 
@@ -383,7 +399,7 @@ Partial Public Class frmContactPro
         End If
 
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Known bracketed aliases are replaced by the matching message field. Any other text is
@@ -518,6 +534,7 @@ Partial Public Class frmContactPro
 
     Private Sub btnSetSchedule_Click(sender As System.Object, e As System.EventArgs) Handles btnAddSelected.Click
         Schedule_Process_Update()
+        Schedule_Process_Set()
     End Sub
 
     Private Sub btnResetSchedule_Click_1(sender As System.Object, e As System.EventArgs) Handles btnResetSchedule.Click
@@ -743,7 +760,7 @@ Partial Public Class frmContactPro
     End Sub
 
     Sub Schedule_ContactList_Interface_lstResultList_Fill(ByVal sValue As String)
-        cmbContactListSchedule.Text = sValue
+        lstResultList.Text = sValue
     End Sub
 
 
@@ -792,13 +809,12 @@ Partial Public Class frmContactPro
         lblUrlFillForm.Text = sValue
     End Sub
 
+    ' Every contact list: the schedule's list is one for all categories, and this fills at start,
+    ' before a category is current.
     Sub Schedule_Interface_cmbContactListSchedule_FillOption()
         cmbContactListSchedule.Items.Clear()
-        sSql = "SELECT sContactListName FROM tblContactList WHERE iCategoryId = ? ORDER BY sContactListName"
-        cmCategory.Parameters.Clear()
-        cmCategory.Parameters.AddWithValue("?", iCurCategoryId)
+        sSql = "SELECT sContactListName FROM tblContactList ORDER BY sContactListName"
         Db_Data_Execute("Select", sSql)
-        cmCategory.Parameters.Clear()
         For i As Integer = 0 To mDb.dtQuery.Rows.Count - 1
             Schedule_Interface_cmbContactListSchedule_Add(mDb.dtQuery.Rows(i)("sContactListName"))
         Next
@@ -826,20 +842,29 @@ Partial Public Class frmContactPro
     End Sub
 
     Sub Schedule_Repeat_Logic_Init()
-        If iIntervalSchedule > 0 Then tmrRepeatSchedule.Interval = iIntervalSchedule * 60 * 1000
         Schedule_Stat_Interface_lblCycle_Fill("-")
         Schedule_Stat_Interface_lblCycleStartTime_Fill("-")
     End Sub
 
-    ' The repeat runs only while the schedule is on and has an interval.
+    ' The repeat runs only while the schedule is on and has an interval: one interval after a run
+    ' ends, it starts the run again.
     Sub Schedule_Repeat_Process_Check()
+        If iIntervalSchedule > 0 Then tmrRepeatSchedule.Interval = iIntervalSchedule * 60 * 1000
         tmrRepeatSchedule.Enabled = Schedule_Interface_chkOnSchedule_Get() And iIntervalSchedule > 0
+    End Sub
+
+    Private Sub tmrRepeatSchedule_Tick(sender As Object, e As EventArgs) Handles tmrRepeatSchedule.Tick
+        Schedule_Submit_Process_Reset()
+        If Schedule_Interface_chkOnSchedule_Get() = False Then Exit Sub
+        Schedule_Stat_Process_SetStat()
+        Schedule_Submit_Process_Start()
     End Sub
 
     Sub Schedule_Stat_Logic_Init()
         sCurIndexSchedule = "-"
         Schedule_Stat_Interface_lblIndexSchedule_Fill()
         iTotalSubmitAllTime = mDb.Db_GetDataLong(0, "SELECT iValue FROM tblValue WHERE sCategory = 'Schedule' AND sGroup = 'AllTimeStat' AND sDesc = 'TotalSubmit'", "iValue")
+        sStartTimeSubmitAllTime = mDb.Db_GetDataString(0, "SELECT sValue FROM tblValue WHERE sCategory = 'Schedule' AND sGroup = 'AllTimeStat' AND sDesc = 'TotalSubmit'", "sValue")
         Schedule_Stat_Interface_lblTotalScheduleAllTime_Fill()
         Schedule_Stat_Interface_lblStartScheduleAllTime_Fill()
     End Sub
@@ -850,10 +875,25 @@ Partial Public Class frmContactPro
         tmrPageTimeLimitSchedule.Enabled = False
     End Sub
 
+    Sub Schedule_Submit_PageTimeLimit_Process_Stop()
+        tmrPageTimeLimitSchedule.Enabled = False
+    End Sub
+
+    ' A page that never confirms moves the run on to the next form.
+    Private Sub tmrPageTimeLimitSchedule_Tick(sender As Object, e As EventArgs) Handles tmrPageTimeLimitSchedule.Tick
+        Schedule_Submit_Process_Next()
+    End Sub
+
     Sub Schedule_List_Process_Init()
         cmbCommandScheduleList.Items.Clear()
         cmbCommandScheduleList.Items.Add("Refresh")
         cmbCommandScheduleList.Text = "Refresh"
+        Schedule_List_Process_Fill()
+    End Sub
+
+    Sub Schedule_List_Process_Fill()
+        ' Unbound while refilled: Mono's grid does not follow a bound table refilled in place.
+        dgListSchedule.DataSource = Nothing
         sSql = "SELECT sUrl, sTestStatus, sUsedStatus, oStartDate FROM tblContactForm WHERE iContactListId = ? ORDER BY sUrl"
         cmDb.Parameters.Clear()
         cmDb.Parameters.AddWithValue("?", iContactListIdSchedule)
@@ -863,44 +903,132 @@ Partial Public Class frmContactPro
         lblRecordCountScheduleList.Text = rsListSchedule.Rows.Count & " Record(s)"
     End Sub
 
+    Function Schedule_List_Interface_cmbCommandScheduleList_Get() As String
+        Return cmbCommandScheduleList.Text.Trim
+    End Function
+
+    Private Sub btnGoScheduleList_Click(sender As Object, e As EventArgs) Handles btnGoScheduleList.Click
+        If Schedule_List_Interface_cmbCommandScheduleList_Get() = "Refresh" Then
+            Schedule_List_Process_Fill()
+        End If
+    End Sub
+
     Sub Schedule_Stat_Logic_Reset()
-        Throw New NotImplementedException("Issue 8: Schedule_Stat_Logic_Reset")
+        iCycleSchedule = 0
+        iTotalSubmitSchedule = 0
+        Schedule_Stat_Interface_lblStartSchedule_Fill("-")
+        Schedule_Stat_Interface_lblTotalSchedule_Fill("-")
+        Schedule_Stat_Interface_lblLastSubmitSchedule_Fill("-")
+        sCurrentUrlSubmit = "-"
+        Schedule_Stat_Interface_lblCurrentUrlSchedule_Fill()
+        Schedule_Stat_Logic_Init()
+        Schedule_Repeat_Logic_Init()
     End Sub
 
+    ' The all-time statistics start again from now; the start time is kept beside the total.
     Sub Schedule_Stat_Logic_ResetAllTime()
-        Throw New NotImplementedException("Issue 8: Schedule_Stat_Logic_ResetAllTime")
+        iTotalSubmitAllTime = 0
+        Schedule_Stat_Process_UpdateTotalSubmitAllTime()
+        sStartTimeSubmitAllTime = Now.ToString
+        sSql = "UPDATE tblValue SET sValue = ? WHERE sCategory = 'Schedule' AND sGroup = 'AllTimeStat' AND sDesc = 'TotalSubmit'"
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", sStartTimeSubmitAllTime)
+        Db_Data_Execute("Update", sSql)
+        cmCategory.Parameters.Clear()
+        Schedule_Stat_Interface_lblTotalScheduleAllTime_Fill()
+        Schedule_Stat_Interface_lblStartScheduleAllTime_Fill()
     End Sub
 
+    ' Each start is one cycle; the first start after a reset starts the statistics.
     Sub Schedule_Stat_Process_SetStat()
-        Throw New NotImplementedException("Issue 8: Schedule_Stat_Process_SetStat")
+        If iCycleSchedule = 0 Then Schedule_Stat_Interface_lblStartSchedule_Fill(Now.ToString)
+        iCycleSchedule += 1
+        Schedule_Stat_Interface_lblCycle_Fill(iCycleSchedule)
+        Schedule_Stat_Interface_lblCycleStartTime_Fill(Now.ToString)
+        Schedule_Stat_Interface_lblTotalSchedule_Fill(iTotalSubmitSchedule)
     End Sub
 
+    Sub Schedule_Stat_Process_CountSubmit()
+        iTotalSubmitSchedule += 1
+        iTotalSubmitAllTime += 1
+        Schedule_Stat_Process_UpdateTotalSubmitAllTime()
+        Schedule_Stat_Interface_lblTotalSchedule_Fill(iTotalSubmitSchedule)
+        Schedule_Stat_Interface_lblTotalScheduleAllTime_Fill()
+        Schedule_Stat_Interface_lblLastSubmitSchedule_Fill(Now.ToString)
+    End Sub
+
+    ' Stops the run: no page is waited for, and the repeat waits for the next run's end.
     Sub Schedule_Submit_Process_Reset()
-        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_Reset")
+        sPhaseSchedule = ""
+        iCurIndexSchedule = -1
+        Schedule_Submit_PageTimeLimit_Process_Stop()
+        tmrRepeatSchedule.Enabled = False
     End Sub
 
+    ' Loads the forms of the scheduled list whose test status is the one set ("All" takes every
+    ' form), and goes to the first.
     Sub Schedule_Submit_Process_Start()
-        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_Start")
+        sSql = "SELECT * FROM tblContactForm WHERE iContactListId = ? AND (? = 'All' OR sTestStatus = ?) ORDER BY iContactFormId"
+        cmDb.Parameters.Clear()
+        cmDb.Parameters.AddWithValue("?", iContactListIdSchedule)
+        cmDb.Parameters.AddWithValue("?", sTestStatusSchedule)
+        cmDb.Parameters.AddWithValue("?", sTestStatusSchedule)
+        mDb.Db_Data_Execute2("Select", sSql, dtFormSchedule)
+        cmDb.Parameters.Clear()
+        iTotalRecordSchedule = dtFormSchedule.Rows.Count
+        Schedule_Submit_Process_Next()
     End Sub
 
+    ' Navigates to the next form in phase "FillForm"; after the last one the run is over and the
+    ' repeat, when on, is due one interval later.
     Sub Schedule_Submit_Process_Next()
-        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_Next")
+        Schedule_Submit_PageTimeLimit_Process_Stop()
+        iCurIndexSchedule += 1
+        If iCurIndexSchedule < iTotalRecordSchedule Then
+            sCurIndexSchedule = ""
+            Schedule_Stat_Interface_lblIndexSchedule_Fill()
+            sCurrentUrlSubmit = dtFormSchedule.Rows(iCurIndexSchedule)("sUrl")
+            Schedule_Stat_Interface_lblCurrentUrlSchedule_Fill()
+            sPhaseSchedule = "FillForm"
+            wbSchedule.Navigate(sCurrentUrlSubmit)
+        Else
+            sPhaseSchedule = ""
+            Schedule_Repeat_Process_Check()
+            If tmrRepeatSchedule.Enabled Then Schedule_Stat_Interface_lblCycleStartTime_Fill(Now.AddMinutes(iIntervalSchedule).ToString)
+        End If
     End Sub
 
     Sub Schedule_Submit_Process_FillForm()
-        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_FillForm")
+        sSql = "SELECT * FROM tblContactFormField WHERE iContactFormId = ?"
+        cmDb.Parameters.Clear()
+        cmDb.Parameters.AddWithValue("?", dtFormSchedule.Rows(iCurIndexSchedule)("iContactFormId"))
+        mDb.Db_Data_Execute2("Select", sSql, dtFormFieldSchedule)
+        cmDb.Parameters.Clear()
+        FillForm_Process_FillForm(wbSchedule, dtFormFieldSchedule)
     End Sub
 
     Function Schedule_Submit_Process_SubmitForm() As Boolean
-        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_SubmitForm")
+        If App_Account_Logic_Check() = False Then
+            MsgBox("You Have Reached Your Account Limit")
+            Return False
+        End If
+        Return FillForm_Process_SubmitForm(wbSchedule, dtFormSchedule.Rows(iCurIndexSchedule)("sSubmitFormType"), dtFormSchedule.Rows(iCurIndexSchedule)("sSubmitValue"))
     End Function
 
+    ' The confirming page records the submission for the form and in the statistics, and the run
+    ' goes on.
     Sub Schedule_Submit_Process_HandleDocumentCompleted_AtConfirmPhase()
-        Throw New NotImplementedException("Issue 8: Schedule_Submit_Process_HandleDocumentCompleted_AtConfirmPhase")
+        sSql = "UPDATE tblContactForm SET sUsedStatus = 'Success', oStartDate = Now() WHERE iContactFormId = ?"
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", dtFormSchedule.Rows(iCurIndexSchedule)("iContactFormId"))
+        Db_Data_Execute("Update", sSql)
+        cmCategory.Parameters.Clear()
+        Schedule_Stat_Process_CountSubmit()
+        Schedule_Submit_Process_Next()
     End Sub
 
     Sub Schedule_Submit_PageTimeLimit_Process_Start()
-        Throw New NotImplementedException("Issue 8: Schedule_Submit_PageTimeLimit_Process_Start")
+        tmrPageTimeLimitSchedule.Enabled = True
     End Sub
 
     Sub FillForm_ContextMenu_Logic_Add()
