@@ -13,7 +13,7 @@ Public Class ScheduleTests
 
     ' The list "Leads" (scheduled) holds three stored forms: the harbour's (submitted as sHarbourType
     ' says), the bakery's first form and, with another test status, the garden's.
-    Private Shared Sub SetUp(Optional ByVal sHarbourType As String = "By Form Name", Optional ByVal sHarbourValue As String = "enquiry")
+    Private Shared Sub SetUp(Optional ByVal sHarbourType As String = "Submit By Form - Name", Optional ByVal sHarbourValue As String = "enquiry")
         FreshInstall()
         UseWebStandIn()
         File.Delete(sPostsFile)
@@ -25,8 +25,8 @@ Public Class ScheduleTests
         Sql("UPDATE tblValue SET sValue = 'New' WHERE sCategory = 'Schedule' AND sDesc = 'Status'")
         Sql("INSERT INTO tblContactForm(iContactListId, sUrl, sSubmitFormType, sSubmitValue, sTestStatus) VALUES" &
             "(1, 'http://harbourplumbing.example/contact.html', '" & sHarbourType & "', '" & sHarbourValue & "', 'New')," &
-            "(1, 'http://citybakery.example/contact.html', 'By Form First', '', 'New')," &
-            "(1, 'http://greenleafgardens.example/contactus.html', 'By Form Name', 'quote', 'Success')")
+            "(1, 'http://citybakery.example/contact.html', 'Submit By Form - First', '', 'New')," &
+            "(1, 'http://greenleafgardens.example/contactus.html', 'Submit By Form - Name', 'quote', 'Success')")
         Sql("INSERT INTO tblContactFormField(iContactFormId, sFieldName, sFieldValue) VALUES(1, 'name', '[name]'), (1, 'message', '[message]'), (2, 'fullname', '[name]')")
     End Sub
 
@@ -96,7 +96,7 @@ Public Class ScheduleTests
               End Sub)
         Dim asPosts = Posts()
         Assert.Equal(2, asPosts.Length)
-        Assert.Matches("POST\thttp://harbourplumbing.example/contact.html\tname=Ann&.*message=Hi\+there", asPosts(0))
+        Assert.Matches("POST\thttp://harbourplumbing.example/contact.html\tname=Ann&.*message=Hi\+there%0D%0A%0D%0ASent\+with", asPosts(0))
         Assert.Matches("POST\thttp://citybakery.example/thanks.html\tfullname=Ann&", asPosts(1))
         Assert.Equal(2L, Sql("SELECT iValue FROM tblValue WHERE sDesc = 'TotalSubmit'").Rows(0)(0))
         Assert.Equal(2L, Sql("SELECT Count(*) FROM tblContactForm WHERE sUsedStatus = 'Success' AND oStartDate IS NOT NULL").Rows(0)(0))
@@ -132,7 +132,7 @@ Public Class ScheduleTests
     <Fact>
     Public Sub APageThatNeverConfirmsMovesTheRunOn()
         ' The harbour's stored button value is its hidden field's: the click sends nothing.
-        SetUp("By Submit Button Name", "website")
+        SetUp("Submit By Button - Name", "website")
         RunUi(Sub()
                   Using oAnswer As New MessageBoxAnswerer
                       Dim m = OpenMain()
