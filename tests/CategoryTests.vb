@@ -11,14 +11,9 @@ Public MustInherit Class KeywordMainWindowTest
         UseWebStandIn()
         RunUi(Sub()
                   Using oAnswer As New MessageBoxAnswerer
-                      Dim f As New frmLogin
-                      f.Show()
-                      f.txtUserName.Text = "demo"
-                      f.txtPassword.Text = "demo123"
-                      f.btnLogin.PerformClick()
-                      Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
+                      Dim m = LogInToMain()
                       oAnswer.Messages.Clear()
-                      oBody(OpenForm(Of frmContactPro)(), oAnswer)
+                      oBody(m, oAnswer)
                   End Using
               End Sub)
     End Sub

@@ -16,13 +16,7 @@ Public Class ContactTests
         For Each s In asContact
             Sql("INSERT INTO tblContact(iCategoryId, iContactListId, sUrl, sUsedStatus, iAlexa, bSelected) VALUES(1, " & s & ")")
         Next
-        Dim f As New frmLogin
-        f.Show()
-        f.txtUserName.Text = "demo"
-        f.txtPassword.Text = "demo123"
-        f.btnLogin.PerformClick()
-        Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
-        Dim m = OpenForm(Of frmContactPro)()
+        Dim m = LogInToMain()
         m.tabApp.SelectTab("tabContactList")
         Return m
     End Function

@@ -44,13 +44,7 @@ Public Class FillFormTests
 
     ' Logs in, picks the list "Sydney" and shows the Fill Form tab.
     Private Shared Function OpenFillForm(Optional ByVal sUserName As String = "demo") As frmContactPro
-        Dim f As New frmLogin
-        f.Show()
-        f.txtUserName.Text = sUserName
-        f.txtPassword.Text = "demo123"
-        f.btnLogin.PerformClick()
-        Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
-        Dim m = OpenForm(Of frmContactPro)()
+        Dim m = LogInToMain(sUserName)
         m.cmbContactListName.SelectedItem = "Sydney"
         m.tabApp.SelectTab("tabFillForm")
         Return m

@@ -32,13 +32,7 @@ Public Class ScheduleTests
 
     ' Logs in and opens the Schedule tab (a button on a hidden tab takes no click).
     Private Shared Function OpenMain() As frmContactPro
-        Dim f As New frmLogin
-        f.Show()
-        f.txtUserName.Text = "demo"
-        f.txtPassword.Text = "demo123"
-        f.btnLogin.PerformClick()
-        Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
-        Dim m = OpenForm(Of frmContactPro)()
+        Dim m = LogInToMain()
         m.tabApp.SelectedTab = m.tabListSchedule
         Return m
     End Function

@@ -7,14 +7,7 @@ Public Class SettingTests
 
     ' Logs in (remembered) and shows the Setting tab with the given page of its own tabs.
     Private Shared Function LogIn(Optional ByVal iPage As Integer = 0) As frmContactPro
-        Dim f As New frmLogin
-        f.Show()
-        f.txtUserName.Text = "demo"
-        f.txtPassword.Text = "demo123"
-        f.chkRemember.Checked = True
-        f.btnLogin.PerformClick()
-        Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
-        Dim m = OpenForm(Of frmContactPro)()
+        Dim m = LogInToMain("demo", True)
         m.tabApp.SelectedTab = m.tabSetting
         m.TabControl2.SelectedIndex = iPage
         Return m
@@ -224,13 +217,7 @@ Public Class SettingTests
         UseWebStandIn()
         RunUi(Sub()
                   Using oAnswer As New MessageBoxAnswerer
-                      Dim f As New frmLogin
-                      f.Show()
-                      f.txtUserName.Text = "demooff"
-                      f.txtPassword.Text = "demo123"
-                      f.btnLogin.PerformClick()
-                      Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
-                      Dim m = OpenForm(Of frmContactPro)()
+                      Dim m = LogInToMain("demooff")
                       Assert.True(WaitFor(Function() m.wbAd.ReadyState = WebBrowserReadyState.Complete))
                       Assert.Equal("Keyword Manager", m.wbAd.Document.Title)
                       For Each oLink In {m.lnklblTutorial, m.lnklblAsk}

@@ -121,6 +121,18 @@ Public Module TestSupport
         Return True
     End Function
 
+    ' Logs in through the login window, as a user does, and returns the main window it opens.
+    Public Function LogInToMain(Optional ByVal sUserName As String = "demo", Optional ByVal bRemember As Boolean = False) As WindowsApplication1.frmContactPro
+        Dim f As New WindowsApplication1.frmLogin
+        f.Show()
+        f.txtUserName.Text = sUserName
+        f.txtPassword.Text = "demo123"
+        f.chkRemember.Checked = bRemember
+        f.btnLogin.PerformClick()
+        Assert.True(WaitFor(Function() OpenForm(Of WindowsApplication1.frmContactPro)() IsNot Nothing))
+        Return OpenForm(Of WindowsApplication1.frmContactPro)()
+    End Function
+
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
     End Function
