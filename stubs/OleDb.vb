@@ -306,6 +306,13 @@ Namespace Global.System.Data.OleDb
                 ordinals(i) = col.Ordinal
             Next
 
+            ' Mono's DataGridView, bound to this table with its new row shown, answers the reset
+            ' that ends the load by moving to its old first row (the new row) and adding a row to
+            ' the view, and so shows none of the rows filled. The view lends no new row while the
+            ' reset is raised, and one more reset (the default sort set and unset) has the grid
+            ' rebuild its rows with its new row last.
+            Dim oView As DataView = table.DefaultView
+            Dim bAllowNew As Boolean = oView.AllowNew
             table.BeginLoadData()
             Try
                 For Each values As Object() In rows
@@ -315,9 +322,13 @@ Namespace Global.System.Data.OleDb
                     Next
                     table.LoadDataRow(items, True)
                 Next
+                oView.AllowNew = False
             Finally
                 table.EndLoadData()
+                oView.AllowNew = bAllowNew
             End Try
+            oView.ApplyDefaultSort = True
+            oView.ApplyDefaultSort = False
             Return rows.Count
         End Function
 
