@@ -402,6 +402,10 @@ Namespace Global.System.Windows.Forms
             oDocument.Activate(Me)
         End Sub
 
+        Public Function GetElementsByTagName(ByVal tagName As String) As HtmlElementCollection
+            Return New HtmlElementCollection(Node.Descendants(tagName.ToLowerInvariant()).Select(Function(n) New HtmlElement(oDocument, n)))
+        End Function
+
         ' "submit" on a form; "click" on a submit input or button submits its form, on a check box
         ' or radio button ticks it, on a link follows it; "focus".
         Public Function InvokeMember(ByVal methodName As String, ByVal ParamArray parameter() As Object) As Object
