@@ -131,10 +131,10 @@ Partial Public Class frmContactPro
         End If
 
     End Sub
-    Private Sub cmbCommandFindContact_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCommandFindContactCommand.SelectedIndexChanged
+    Private Sub cmbCommandFindContact_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCommandFindContact.SelectedIndexChanged
         FindContact_Logic_Custom_Start()
     End Sub
-    Private Sub dgFindContact_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgFindContact_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgFindContact.CellValueChanged
         FindContact_Process_UpdateCellValueChange()
     End Sub
     Private Sub dgFindContact_CellContextMenuStripChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
@@ -155,6 +155,7 @@ Partial Public Class frmContactPro
     Sub FindContact_Logic_Init()
         FindContact_Process_Init_Reset()
         FindContact_Process_Init_Set()
+        FindContact_Resize_Process_Init()
         FindContact_Data_Open()
         FindContact_Interface_dgFindContact_Init()
         FindContact_FindTarget_Interface_wbFindTarget_Init()
@@ -247,11 +248,16 @@ Partial Public Class frmContactPro
     End Sub
     Sub FindContact_Process_Custom_Start()
         FindContact_Process_Clear()
+        ' Every command searches with the engines, country and pages chosen below.
+        FindContact_Interface_cmbValue2FindContact_FillOption()
+        FindContact_Interface_cmbValue3FindContact_FillOption()
+        FindContact_Interface_cmbValue4FindContact_FillOption()
         If FindContact_Interface_CmbCommandFindContact_Get() = "Get Search Engine Result - By Keyword" Then
             FindContact_Interface_lblInstruction1FindContact_Fill("Enter Keyword")
             Exit Sub
         End If
         If FindContact_Interface_CmbCommandFindContact_Get() = "Get Search Engine Result - By Keyword List" Then
+            FindContact_Interface_cmbValue1FindContact_FillOption()
             FindContact_Interface_lblInstruction1FindContact_Fill("Select Keyword List")
             Exit Sub
         End If
@@ -279,7 +285,7 @@ Partial Public Class frmContactPro
     Sub FindContact_Data_Open()
         ' "1 = 1" lets each optional filter be appended with AND.
         Dim sSql As String = "SELECT * FROM tblFindContact WHERE 1 = 1"
-        If sFilterMode = "Research" Then
+        If sModeFindContact = "Research" Then
             ' Single quotes are doubled for the SQL literal, so o'neil becomes 'o''neil'. The
             ' filter matches the text anywhere in sUrl.
             sSql &= " AND sUrl LIKE '%" & Replace(FunctionSearch_Interface_cmbSearchResearch_Get(), "'", "''") & "%' "
@@ -518,9 +524,9 @@ Partial Public Class frmContactPro
     End Sub
     Sub FindContact_FindTarget_Process_ResetAtInit()
         ' Removes every row from both tables, whatever run produced them.
-        sSql = "DELETE * FROM tblContactForm "
+        sSql = "DELETE * FROM tblFindContactForm "
         Db_Data_Execute("Delete", sSql)
-        sSql = "DELETE * FROM tblContactFormField "
+        sSql = "DELETE * FROM tblFindContactFormField "
         Db_Data_Execute("Delete", sSql)
 
         ' -1, so the first Iterate makes the grand index 0.
@@ -646,31 +652,154 @@ Partial Public Class frmContactPro
     End Sub
 
     Sub FindContact_FindTarget_Process_UpdateUsedStatus(ByVal sUsedStatus As String)
-        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Process_UpdateUsedStatus")
+        sSql = "UPDATE tblFindContact SET sUsedStatus = ? WHERE iFindContactId = ?"
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", sUsedStatus)
+        cmCategory.Parameters.AddWithValue("?", CLng(aiFindContactId(iCurIndexFindTarget)))
+        Db_Data_Execute("Update", sSql)
+        cmCategory.Parameters.Clear()
     End Sub
 
     Sub FindContact_FindTarget_Process_UpdateProgress()
-        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Process_UpdateProgress")
+        ' Indices are zero-based, so 1 is added for display. The total counts every result row.
+        lblKeywordIndex.Text = "Status: Finding Contact Form - " & _
+        "Url " & CStr(iCurrentGrandIndexFindTarget + 1) & " Of " & CStr(iGrandTotalFindTarget) & " " & _
+            "(" & asLinks(iCurIndexFindTarget) & ")"
     End Sub
 
     Sub FindContact_FindTarget_PageTimeLimit_Process_Start()
-        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_PageTimeLimit_Process_Start")
+        ' Stopped first, so a page that completed in time does not shorten the next page's limit.
+        tmrPageTimeLimitFindTarget.Enabled = False
+        tmrPageTimeLimitFindTarget.Enabled = True
+    End Sub
+
+    Private Sub tmrPageTimeLimitFindTarget_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPageTimeLimitFindTarget.Tick
+        ' The page did not complete in time: its row stays 'Not-Found' and the run moves on.
+        tmrPageTimeLimitFindTarget.Enabled = False
+        FindContact_FindTarget_Process_Iterate()
     End Sub
 
     Sub FindContact_FindTarget_Data_Open()
-        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Data_Open")
+        ' The run writes its statuses to tblFindContact, which the find contact grid shows.
+        FindContact_Data_Open()
     End Sub
 
+    ''' <summary>
+    ''' The page's contact form is stored with its fields; a page without one keeps 'Not-Found'.
+    ''' </summary>
     Sub FindContact_FindTarget_Process_FindTarget()
-        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Process_FindTarget")
+        Dim iForm As Integer = FindContact_FindTarget_Helper_GetContactFormIndex()
+        If iForm = -1 Then
+            Exit Sub
+        End If
+        FindContact_FindTarget_Process_SetForm(iForm)
+        FindContact_FindTarget_Process_SetField(wbFindTarget.Document.Forms(iForm))
+        FindContact_FindTarget_Process_AddRecord()
+        FindContact_FindTarget_Process_UpdateUsedStatus("Found")
     End Sub
+
+    ''' <summary>
+    ''' Sets the submit type the fill form code compares: the form's name (or id) when it has one,
+    ''' else the first form, else its action.
+    ''' </summary>
+    Sub FindContact_FindTarget_Process_SetForm(ByVal iForm As Integer)
+        Dim oForm As HtmlElement = wbFindTarget.Document.Forms(iForm)
+        sUrl = wbFindTarget.Url.ToString
+        sFillFormType = "By Name"
+        sFormName = oForm.Name & ""
+        If sFormName = "" Then
+            sFormName = oForm.Id & ""
+        End If
+        If sFormName <> "" Then
+            sSubmitFormType = "By Form Name"
+            sSubmitValue = sFormName
+        ElseIf iForm = 0 Then
+            sSubmitFormType = "By Form First"
+            sSubmitValue = ""
+        Else
+            sSubmitFormType = "By Form Action"
+            sSubmitValue = oForm.GetAttribute("action")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Takes the form's named text boxes, lists and message boxes, each with the message value
+    ''' its name suggests.
+    ''' </summary>
+    Sub FindContact_FindTarget_Process_SetField(ByVal oForm As HtmlElement)
+        Array_Clear(asField)
+        Array_Clear(asFieldValue)
+        For Each sTag As String In New String() {"input", "select", "textarea"}
+            For Each oField As HtmlElement In oForm.GetElementsByTagName(sTag)
+                If oField.Name <> "" And (sTag <> "input" Or InStr("|text|email|tel|url||", "|" & LCase(oField.GetAttribute("type")) & "|") > 0) Then
+                    Array_Add(asField, oField.Name)
+                    Array_Add(asFieldValue, FindContact_FindTarget_Helper_GetFieldValue(sTag, oField.Name, oField.GetAttribute("value")))
+                End If
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The index of the first form holding a message box (search and newsletter forms have none),
+    ''' or -1.
+    ''' </summary>
+    Function FindContact_FindTarget_Helper_GetContactFormIndex() As Integer
+        Dim i As Integer
+        For i = 0 To wbFindTarget.Document.Forms.Count - 1
+            If wbFindTarget.Document.Forms(i).GetElementsByTagName("textarea").Count > 0 Then
+                Return i
+            End If
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' The message value for a field: a message box takes the message; another field the value of
+    ''' the first word its name holds (your_email gives [email]); else what the field holds.
+    ''' </summary>
+    Function FindContact_FindTarget_Helper_GetFieldValue(ByVal sTag As String, ByVal sName As String, ByVal sValue As String) As String
+        Dim asWord() As String = {"mail", "phone", "tel", "last", "company", "subject", "address", "city", "state", "zip", "country", "url", "name"}
+        Dim asValue() As String = {"[email]", "[phone]", "[phone]", "[last_name]", "[company]", "[subject]", "[address]", "[city]", "[state]", "[zip]", "[country]", "[url]", "[name]"}
+        Dim i As Integer
+        If sTag = "textarea" Then
+            Return "[message]"
+        End If
+        For i = 0 To asWord.Length - 1
+            If InStr(sName, asWord(i), CompareMethod.Text) > 0 Then
+                Return asValue(i)
+            End If
+        Next
+        Return sValue
+    End Function
 
     Function FindContact_FindTarget_Helper_IsAContactPage(ByVal sUrl As String) As Boolean
-        Throw New NotImplementedException("Issue 6: FindContact_FindTarget_Helper_IsAContactPage")
+        ' A contact page names itself in its address: contact.html, contactus.html, contact-us.php.
+        Return InStr(sUrl, "contact", CompareMethod.Text) > 0
     End Function
 
     Sub FindContact_GetSER_Logic_Start()
-        Throw New NotImplementedException("Issue 6: FindContact_GetSER_Logic_Start")
+        FindContact_GetSER_Process_Reset()
+        FindContact_GetSER_Process_SetMode()
+        FindContact_GetSER_Process_SetTotal()
+        FindContact_GetSER_Process_SetKeywordList()
+        FindContact_GetSER_Logic_Next_Keyword()
+    End Sub
+
+    Sub FindContact_GetSER_Process_SetMode()
+        sGetSERMode = "Research"
+        If FindContact_Interface_CmbCommandFindContact_Get() = "Get Search Engine Result - By Keyword" Then
+            sKeywordSourceGetSER = "Input"
+        ElseIf FindContact_Interface_CmbCommandFindContact_Get() = "Get Search Engine Result - By Keyword List" Then
+            sKeywordSourceGetSER = "List"
+        Else
+            sKeywordSourceGetSER = "Selected"
+        End If
+    End Sub
+
+    Sub FindContact_GetSER_Process_SetTotal()
+        ' "Google & Yahoo & Bing" names three engines, "Google & Bing" two, each other choice one.
+        iTotalSearchEngine = Split(FindContact_Interface_cmbValue2FindContact_Get(), "&").Length
+        iTotalPage = Val(FindContact_Interface_cmbValue4FindContact_Get())
     End Sub
 
 End Class

@@ -98,6 +98,8 @@ Partial Public Class frmContactPro
                 iTotalKeywordGetSER = 1
                 Array_Add(asKeyword, _
                           FindContact_Interface_cmbValue1FindContact_Get)
+                ' A typed keyword has no row, so its status update matches none.
+                Array_Add(asKeywordId, "-1")
             End If
 
         ElseIf sKeywordSourceGetSER = "List" Then
@@ -202,13 +204,13 @@ Partial Public Class frmContactPro
         ' "plumber+sydney+contact+us".
         sUrlQuery = sUrlQuery & asKeyword(iCurIndexKeywordGetSER).Trim.Replace(" ", "+") & "+contact+us"
         If sCurSearchEngine = "Google" Then
-            ' Every engine pages by result offset at 10 per page, so iPageIndex 2 gives start=20,
-            ' or b=20 for Yahoo and first=20 for Bing.
-            sUrlQuery = sUrlQuery & "&start=" & CStr(iPageIndex * 10)
+            ' Every engine pages by result offset at 10 per page, so iCurIndexPage 2 gives
+            ' start=20, or b=20 for Yahoo and first=20 for Bing.
+            sUrlQuery = sUrlQuery & "&start=" & CStr(iCurIndexPage * 10)
         ElseIf sCurSearchEngine = "Yahoo" Then
-            sUrlQuery = sUrlQuery & "&b=" & CStr(iPageIndex * 10)
+            sUrlQuery = sUrlQuery & "&b=" & CStr(iCurIndexPage * 10)
         ElseIf sCurSearchEngine = "Bing" Then
-            sUrlQuery = sUrlQuery & "&first=" & CStr(iPageIndex * 10)
+            sUrlQuery = sUrlQuery & "&first=" & CStr(iCurIndexPage * 10)
         End If
     End Sub
 
@@ -635,7 +637,7 @@ Partial Public Class frmContactPro
             "VALUES('" & Sql_Text(sUrl) & "','" & _
                             Sql_Text(asKeyword(iCurIndexKeywordGetSER)) & "','" & _
                                 Sql_Text(sCurSearchEngine) & "'," & _
-                                    CStr(iPageIndex + 1) & ",'" & _
+                                    CStr(iCurIndexPage + 1) & ",'" & _
                           "New" & "'" & _
                           ")"
 
@@ -652,6 +654,17 @@ Partial Public Class frmContactPro
 
         Db_Data_Execute("Insert", sSql)
 
+    End Sub
+
+    Private Sub wbGetSER_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles wbGetSER.DocumentCompleted
+        ' Only the first completion after Next_Page asked for a page is handled, and its time
+        ' limit is stopped, so the page is handled once; frames and the Verify page are not.
+        If bFirstTimeGetSER = False Then
+            Exit Sub
+        End If
+        bFirstTimeGetSER = False
+        FindContact_GetSER_PageTimeLimit_Process_Stop()
+        FindContact_GetSER_Logic_HandleDocumentCompleted()
     End Sub
 
     Private Sub tmrPageTimeLimitGetSER_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPageTimeLimitGetSER.Tick
@@ -678,7 +691,7 @@ Partial Public Class frmContactPro
     End Sub
 
     Private Sub cmbValue1FindContact_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbValue1FindContact.SelectedIndexChanged
-        If FindContact_Interface_CmbCommandFindContact_Get = "Add To Url List" Then
+        If FindContact_Interface_CmbCommandFindContact_Get = "Add To 3. Url List" Then
             FindContact_Move_Logic_HandleCategorySelect()
         End If
     End Sub

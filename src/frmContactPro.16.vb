@@ -56,7 +56,7 @@ Partial Public Class frmContactPro
             GetUrls_Research_Interface_lblNote3GetFindContact_Fill("-")
             GetUrls_Research_Interface_lblNote4GetFindContact_Fill("-")
 
-        ElseIf FindContact_Interface_CmbCommandFindContact_Get() = "Add To Url List" Then
+        ElseIf FindContact_Interface_CmbCommandFindContact_Get() = "Add To 3. Url List" Then
             GetUrls_Research_Interface_lblNote1GetFindContact_Fill("[Select Target Url List]")
             GetUrls_Research_Interface_lblNote2GetFindContact_Fill("-")
             GetUrls_Research_Interface_lblNote3GetFindContact_Fill("-")
@@ -600,7 +600,7 @@ Partial Public Class frmContactPro
 
 #Region "cmbCommand"
 
-    Private Sub cmbCommandFindContactCommand_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbCommandFindContactCommand_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbCommandFindContactCommand.SelectedIndexChanged
         FindContact_Command_Custom_Logic_Start()
     End Sub
 
@@ -664,6 +664,7 @@ Partial Public Class frmContactPro
     Public Sub FindContact_Command_Custom_Process_Set()
         If FindContact_Command_Command_Interface_cmbCommandFindContactCommand_Get = "Move Result To Contact List - All" _
         Or FindContact_Command_Command_Interface_cmbCommandFindContactCommand_Get = "Move Result To Contact List - Selected" Then
+            FindContact_Command_Interface_cmbValue1FindContactCommand_FillContactListOption()
             FindContact_Command_Interface_lblInstructionFindContactCommand_Fill("Select Contact List")
         End If
     End Sub

@@ -100,8 +100,8 @@ Partial Public Class frmContactPro
         ' Only ticked rows whose URL is not already available are inserted.
         For i = 0 To dgFindContact.Rows.Count - 1
             If dgFindContact.Rows(i).Cells("bSelected").Value = True Then
-                If Contact_Contact_Helper_IsUrlAvailable2(mDb.dtQuery.Rows(i)("sUrl")) = False Then
-                    sSql = "INSERT INTO tblContact(iCategoryId,iContactListId,sUrl,sKeyword,sSearchEngine,iPage) VALUES(" & iCurCategoryId & "," & iTargetContactListId & ",'" & Helper_Sql_Text(dgFindContact.Rows(i).Cells("sUrl").Value) & "','" & Helper_Sql_Text(dgContact.Rows(i).Cells("sKeyword").Value) & "','" & Helper_Sql_Text(dgContact.Rows(i).Cells("sSearchEngine").Value) & "'," & dgContact.Rows(i).Cells("iPage").Value & ")"
+                If Contact_Contact_Helper_IsUrlAvailable2(dgFindContact.Rows(i).Cells("sUrl").Value) = False Then
+                    sSql = "INSERT INTO tblContact(iCategoryId,iContactListId,sUrl,sKeyword,sSearchEngine,iPage) VALUES(" & iCurCategoryId & "," & iTargetContactListId & ",'" & Helper_Sql_Text(dgFindContact.Rows(i).Cells("sUrl").Value) & "','" & Helper_Sql_Text(dgFindContact.Rows(i).Cells("sKeyword").Value) & "','" & Helper_Sql_Text(dgFindContact.Rows(i).Cells("sSearchEngine").Value) & "'," & dgFindContact.Rows(i).Cells("iPage").Value & ")"
                     Call Db_Data_Execute("Insert", sSql)
                 End If
             End If
@@ -236,7 +236,7 @@ Partial Public Class frmContactPro
             End If
         Next
 
-        Call FindContact_Process_Output()
+        Call OutputInput_Process_Fill(asOutput)
         ' The tab is selected after the output is built, so it opens already filled.
         tabApp.SelectTab("tabOutputInput") 'Display OutputInput Tab After Displaying the result
 
@@ -377,11 +377,11 @@ Partial Public Class frmContactPro
         sModeResize = "On"
     End Sub
 
-    Private Sub btnResizeGetUrls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnResizeGetUrls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResizeGetUrls.Click
         Call FindContact_Resize_Process_ViewMode()
     End Sub
 
-    Private Sub btnResize_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnResize_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResize.Click
         Call FindContact_Resize_Process_ViewMode()
     End Sub
 
