@@ -22,13 +22,7 @@ Public Class FindContactTests
 
     ' Logs in as demo and shows the Find Contact tab.
     Private Shared Function Open() As frmContactPro
-        Dim f As New frmLogin
-        f.Show()
-        f.txtUserName.Text = "demo"
-        f.txtPassword.Text = "demo123"
-        f.btnLogin.PerformClick()
-        Assert.True(WaitFor(Function() OpenForm(Of frmContactPro)() IsNot Nothing))
-        Dim m = OpenForm(Of frmContactPro)()
+        Dim m = LogInToMain()
         m.tabApp.SelectedTab = m.abFindContact
         Return m
     End Function
