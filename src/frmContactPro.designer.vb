@@ -2962,6 +2962,12 @@ Partial Class frmContactPro
         CType(Me.dgSettingOption, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
+        ' Mono's DataGridView builds its columns again when it first gets a handle, which drops
+        ' what the code sets at start (hidden ids, header texts) on the pages not yet shown: the
+        ' grids get their handles now.
+        For Each dgGrid As System.Windows.Forms.DataGridView In New System.Windows.Forms.DataGridView() {Me.dgFindContact, Me.dgContact, Me.dgFieldFormInfo, Me.dgListSchedule, Me.dgSettingOption}
+            Dim hGrid As System.IntPtr = dgGrid.Handle
+        Next
 
     End Sub
 End Class
