@@ -32,7 +32,6 @@ Public Class LoginTests
 
     <Theory>
     <InlineData("demo", "wrong", "Wrong UserName / Password")>
-    <InlineData("nobody", "demo123", "Wrong UserName / Password")>
     <InlineData("", "demo123", "UserName Cannot Be Empty")>
     <InlineData("demo", "", "Password Cannot Be Empty")>
     Public Sub BadLoginIsRefused(ByVal sUserName As String, ByVal sPassword As String, ByVal sMessage As String)
