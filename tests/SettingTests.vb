@@ -227,6 +227,7 @@ Public Class SettingTests
                   End Using
               End Sub)
         Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllLines(sLog).Length = 2))
-        Assert.Equal({"http://vendor.example/Redir/Keyword-Manager-How_To_Use", "http://vendor.example/Redir/Keyword-Manager-Ask_Question"}, IO.File.ReadAllLines(sLog))
+        ' Each opening runs on its own, so the log's order is not the clicks'.
+        Assert.Equal({"http://vendor.example/Redir/Keyword-Manager-Ask_Question", "http://vendor.example/Redir/Keyword-Manager-How_To_Use"}, IO.File.ReadAllLines(sLog).OrderBy(Function(s) s))
     End Sub
 End Class
