@@ -423,7 +423,7 @@ Partial Public Class frmContactPro
     Public Sub Keyword_Command_SendToOutput_Process_Start()
         Dim i As Integer
 
-        If Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Send Result To Output - New" Then
+        If Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Send Result To Output - New" Or Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Send Result To Output - Add" Then
             OutputInput_Data_Clear()
         End If
 

@@ -490,8 +490,8 @@ Partial Public Class frmContactPro
 
     Public Sub Contact_Command_Output_Process_Output()
 
-        ' "New" clears the output first. Other output commands append to it.
-        If Contact_Command_Interface_cmbCommandContactCommand_Get() = "Send Result To Output - New" Or Contact_Command_Interface_cmbCommandContactCommand_Get() = "Send Result To Output - New" Then
+        ' "New" and "Add" both start the results sent from empty; "Add" then keeps the output box's text after them.
+        If Contact_Command_Interface_cmbCommandContactCommand_Get() = "Send Result To Output - New" Or Contact_Command_Interface_cmbCommandContactCommand_Get() = "Send Result To Output - Add" Then
             OutputInput_Data_Clear()
         End If
 

@@ -207,6 +207,10 @@ Public Class ContactTests
                       Assert.Equal("c.com", GridUrls(m))
                       Assert.Equal("a.com,b.com", Urls("iContactListId = (SELECT iContactListId FROM tblContactList WHERE sContactListName = 'Picked')"))
                       Assert.Contains("Picked", m.cmbContactListName.Items.Cast(Of String))
+
+                      ClickCell(m.dgContact, 0, "bSelected", "OnCellContentClick")
+                      Go(m.cmbCommandContactCommand, "Send Result To Output - Add", m.btnGoContactCommand)
+                      Assert.Equal("c.com" & vbCrLf & "a.com" & vbCrLf & "b.com" & vbCrLf, m.txtOutputInput.Text)
                   End Using
               End Sub)
     End Sub

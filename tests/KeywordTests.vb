@@ -179,8 +179,9 @@ Public Class KeywordTests
                      Assert.Equal("thin crust Complete,cheap pizza New", Ids("SELECT sKeyword || ' ' || sUsedStatus FROM tblKeyword WHERE iKeywordListId = 3"))
                      m.cmbKeywordList.SelectedItem = "Pasta"
                      m.chkAllKeyword.Checked = True
+                     ' Add: Pasta's three ticked keywords, then the output already there, once.
                      Go(m.cmbCommandKeywordCommand, "Send Result To Output - Add", m.btnGoKeywordCommand)
-                     Assert.StartsWith("thin crust" & vbCrLf & "cheap pizza" & vbCrLf & "pasta" & vbCrLf, m.txtOutputInput.Text)
+                     Assert.Equal("pasta" & vbCrLf & "thin crust" & vbCrLf & "cheap pizza" & vbCrLf & "thin crust" & vbCrLf & "cheap pizza" & vbCrLf, m.txtOutputInput.Text)
                  End Sub, sLists & "; UPDATE tblKeyword SET bSelected = 1 WHERE sNote = 'promo'")
     End Sub
 
