@@ -358,7 +358,7 @@ Partial Public Class frmContactPro
         Dim sSql As String
 
         For i = 0 To dgKeyword.Rows.Count - 2
-            If dgKeyword.Rows(i).Cells("bSelected").Value = False Then
+            If dgKeyword.Rows(i).Cells("bSelected").Value = False AndAlso Not (Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Select Result - No Status" AndAlso dgKeyword.Rows(i).Cells("sUsedStatus").Value.ToString <> "") Then
 
                 iSelectedRow = iSelectedRow + 1
                 If iSelectedRow <= Keyword_Command_Interface_cmbValue1KeywordCommand_Get() Then

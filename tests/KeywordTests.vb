@@ -155,6 +155,7 @@ Public Class KeywordTests
                      m.cmbValue1KeywordCommand.Text = sValue
                      m.btnGoKeywordCommand.PerformClick()
                      Assert.Equal(sTicked, Ids("SELECT sKeyword FROM tblKeyword WHERE bSelected ORDER BY 1"))
+                     Assert.Equal(sTicked, String.Join(",", m.dgKeyword.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow AndAlso r.Cells("bSelected").Value = True).Select(Function(r) r.Cells("sKeyword").Value.ToString()).OrderBy(Function(s) s)))
                  End Sub, sLists)
     End Sub
 
