@@ -601,7 +601,7 @@ Partial Public Class frmContactPro
 
     End Sub
 
-    Private Sub lnklblSubscribe_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnklblSubscribe_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkUpgradeAccount.LinkClicked
 
         System.Diagnostics.Process.Start("http://vendor.example/Redir/Keyword-Manager-Register_New_Account/?UserName=" & sUserName)
 

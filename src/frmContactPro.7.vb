@@ -54,8 +54,6 @@ Partial Public Class frmContactPro
     End Sub
 
     Private Sub btnUpgradeAccount_Click(sender As Object, e As EventArgs) Handles btnUpgradeAccount.Click
-        ' Opens the URL taken from the form-info combo with the shell's default handler.
-        Dim sWebsiteUrl As String = Contact_FormInfo_Interface_cmbUrlFormInfo_Get()
-        System.Diagnostics.Process.Start(sWebsiteUrl)
+        lnklblSubscribe_LinkClicked(sender, Nothing)
     End Sub
 End Class

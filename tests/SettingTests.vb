@@ -222,12 +222,38 @@ Public Class SettingTests
                       Assert.Equal("Keyword Manager", m.wbAd.Document.Title)
                       For Each oLink In {m.lnklblTutorial, m.lnklblAsk}
                           Assert.True(oLink.Visible)
-                          GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oLink, {New LinkLabelLinkClickedEventArgs(oLink.Links(0))})
+                          ClickLink(oLink)
                       Next
                   End Using
               End Sub)
         Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllLines(sLog).Length = 2))
         ' Each opening runs on its own, so the log's order is not the clicks'.
         Assert.Equal({"http://vendor.example/Redir/Keyword-Manager-Ask_Question", "http://vendor.example/Redir/Keyword-Manager-How_To_Use"}, IO.File.ReadAllLines(sLog).OrderBy(Function(s) s))
+    End Sub
+
+    ' A Trial account's Upgrade button and Upgrade Account link open the register page for the
+    ' user, whatever the Form Info page's URL box holds.
+    <Fact>
+    Public Sub UpgradeButtonAndLinkOpenTheRegisterPage()
+        Dim sLog As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "xdg-open.log")
+        IO.File.Delete(sLog)
+        FreshInstall()
+        UseWebStandIn()
+        RunUi(Sub()
+                  Using oAnswer As New MessageBoxAnswerer
+                      Dim m = LogInToMain()
+                      Assert.True(m.btnUpgradeAccount.Visible And m.lnkUpgradeAccount.Visible)
+                      m.btnUpgradeAccount.PerformClick()
+                      ClickLink(m.lnkUpgradeAccount)
+                      m.cmbUrlFormInfo.Text = "harbourplumbing.example"
+                      m.btnUpgradeAccount.PerformClick()
+                  End Using
+              End Sub)
+        Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllLines(sLog).Length = 3))
+        Assert.All(IO.File.ReadAllLines(sLog), Sub(s) Assert.Equal("http://vendor.example/Redir/Keyword-Manager-Register_New_Account/?UserName=demo", s))
+    End Sub
+
+    Private Shared Sub ClickLink(ByVal oLink As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oLink, {New LinkLabelLinkClickedEventArgs(oLink.Links(0))})
     End Sub
 End Class
