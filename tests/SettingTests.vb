@@ -211,47 +211,47 @@ Public Class SettingTests
     ' (stubs/bin/xdg-open records them); the ad panel shows the page the ad service names.
     <Fact>
     Public Sub HelpLinksOpenTheirPagesAndTheAdShows()
-        Dim sLog As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "xdg-open.log")
-        IO.File.Delete(sLog)
-        FreshInstall()
-        UseWebStandIn()
-        RunUi(Sub()
-                  Using oAnswer As New MessageBoxAnswerer
-                      Dim m = LogInToMain("demooff")
-                      Assert.True(WaitFor(Function() m.wbAd.ReadyState = WebBrowserReadyState.Complete))
-                      Assert.Equal("Keyword Manager", m.wbAd.Document.Title)
-                      For Each oLink In {m.lnklblTutorial, m.lnklblAsk}
-                          Assert.True(oLink.Visible)
-                          ClickLink(oLink)
-                      Next
-                  End Using
-              End Sub)
-        Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllLines(sLog).Length = 2))
-        ' Each opening runs on its own, so the log's order is not the clicks'.
-        Assert.Equal({"http://vendor.example/Redir/Keyword-Manager-Ask_Question", "http://vendor.example/Redir/Keyword-Manager-How_To_Use"}, IO.File.ReadAllLines(sLog).OrderBy(Function(s) s))
+        Dim asUrl = OpenedUrls("demooff", 2, Sub(m)
+                                                 Assert.True(WaitFor(Function() m.wbAd.ReadyState = WebBrowserReadyState.Complete))
+                                                 Assert.Equal("Keyword Manager", m.wbAd.Document.Title)
+                                                 For Each oLink In {m.lnklblTutorial, m.lnklblAsk}
+                                                     Assert.True(oLink.Visible)
+                                                     ClickLink(oLink)
+                                                 Next
+                                             End Sub)
+        Assert.Equal({"http://vendor.example/Redir/Keyword-Manager-Ask_Question", "http://vendor.example/Redir/Keyword-Manager-How_To_Use"}, asUrl)
     End Sub
 
     ' A Trial account's Upgrade button and Upgrade Account link open the register page for the
     ' user, whatever the Form Info page's URL box holds.
     <Fact>
     Public Sub UpgradeButtonAndLinkOpenTheRegisterPage()
+        Dim asUrl = OpenedUrls("demo", 3, Sub(m)
+                                              Assert.True(m.btnUpgradeAccount.Visible And m.lnkUpgradeAccount.Visible)
+                                              m.btnUpgradeAccount.PerformClick()
+                                              ClickLink(m.lnkUpgradeAccount)
+                                              m.cmbUrlFormInfo.Text = "harbourplumbing.example"
+                                              m.btnUpgradeAccount.PerformClick()
+                                          End Sub)
+        Assert.All(asUrl, Sub(s) Assert.Equal("http://vendor.example/Redir/Keyword-Manager-Register_New_Account/?UserName=demo", s))
+    End Sub
+
+    ' The addresses handed to the default browser (stubs/bin/xdg-open records them) while oClicks
+    ' runs on the main window of sUserName, sorted: each opening runs on its own, so the log's
+    ' order is not the clicks'.
+    Private Shared Function OpenedUrls(ByVal sUserName As String, ByVal iCount As Integer, ByVal oClicks As Action(Of frmContactPro)) As String()
         Dim sLog As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "xdg-open.log")
         IO.File.Delete(sLog)
         FreshInstall()
         UseWebStandIn()
         RunUi(Sub()
                   Using oAnswer As New MessageBoxAnswerer
-                      Dim m = LogInToMain()
-                      Assert.True(m.btnUpgradeAccount.Visible And m.lnkUpgradeAccount.Visible)
-                      m.btnUpgradeAccount.PerformClick()
-                      ClickLink(m.lnkUpgradeAccount)
-                      m.cmbUrlFormInfo.Text = "harbourplumbing.example"
-                      m.btnUpgradeAccount.PerformClick()
+                      oClicks(LogInToMain(sUserName))
                   End Using
               End Sub)
-        Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllLines(sLog).Length = 3))
-        Assert.All(IO.File.ReadAllLines(sLog), Sub(s) Assert.Equal("http://vendor.example/Redir/Keyword-Manager-Register_New_Account/?UserName=demo", s))
-    End Sub
+        Assert.True(WaitFor(Function() IO.File.Exists(sLog) AndAlso IO.File.ReadAllLines(sLog).Length = iCount))
+        Return IO.File.ReadAllLines(sLog).OrderBy(Function(s) s).ToArray()
+    End Function
 
     Private Shared Sub ClickLink(ByVal oLink As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oLink, {New LinkLabelLinkClickedEventArgs(oLink.Links(0))})
