@@ -54,9 +54,9 @@ Module Helper
 
         ' Remove / and \
         If sUrl.Length > 0 AndAlso sUrl(0) = "/" Then
-            sUrl = sUrl.Replace("/", "")
+            sUrl = sUrl.TrimStart("/"c)
         ElseIf sUrl.Length > 0 AndAlso sUrl(0) = "\" Then
-            sUrl = sUrl.Replace("\", "")
+            sUrl = sUrl.TrimStart("\"c)
         End If
 
         ' Remove HTTP://

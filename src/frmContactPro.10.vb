@@ -149,8 +149,9 @@ Partial Public Class frmContactPro
     'Commands
 
     Private Sub btnBrowse_Click_2(sender As System.Object, e As System.EventArgs) Handles btnBrowse.Click
-        dlgOpenFile.ShowDialog()
-        Keyword_Command_ImportKeyword_Interface_txtPathKeywordCommand_Fill(dlgOpenFile.FileName.ToString)
+        If dlgOpenFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            Keyword_Command_ImportKeyword_Interface_txtPathKeywordCommand_Fill(dlgOpenFile.FileName.ToString)
+        End If
     End Sub
 
     Public Sub Keyword_Command_ImportKeyword_Logic_Start()
@@ -218,10 +219,13 @@ Partial Public Class frmContactPro
                     Array_Add(sVolume, asColumn(iVolumeColumn).Trim)
                 End If
 
-                Array_Add(sBid, asColumn(iBidColumn).Trim)
+                If iBidColumn > -1 Then
+                    Array_Add(sBid, asColumn(iBidColumn).Trim)
+                End If
 
             End If
         Next
+        If IsNothing(asKeywords) Then Exit Sub
 
         For i = 0 To asKeywords.Length - 1
             If asKeywords(i).Contains("'") Then
@@ -238,10 +242,13 @@ Partial Public Class frmContactPro
                     End If
                 End If
 
-                If sBid(i).Length = 0 Then
-                    iBid = 0
-                Else
-                    iBid = sBid(i)
+                iBid = 0
+                If iBidColumn > -1 Then
+                    If sBid(i).Length = 0 Then
+                        iBid = 0
+                    Else
+                        iBid = sBid(i)
+                    End If
                 End If
 
                 asKeyword = asKeywords(i).Split(" ")
@@ -297,8 +304,11 @@ Partial Public Class frmContactPro
     Public Sub Keyword_Command_DeleteDuplicate_Process_DeleteDuplicate()
 
         Dim sSql As String
-        sSql = "DELETE * FROM tblKeyword WHERE iKeywordId NOT IN ( SELECT MAX(iKeywordId) FROM tblKeyword GROUP BY sKeyword) AND iKeywordListId = " & iCurKeywordListId
+        sSql = "DELETE * FROM tblKeyword WHERE iKeywordId NOT IN ( SELECT MAX(iKeywordId) FROM tblKeyword WHERE iKeywordListId = ? GROUP BY sKeyword) AND iKeywordListId = " & iCurKeywordListId
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iCurKeywordListId)
         Db_Data_Execute("Delete", sSql)
+        cmCategory.Parameters.Clear()
     End Sub
 
     Public Sub Keyword_GetGoogleSuggest_Process_Start()

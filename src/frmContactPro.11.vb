@@ -284,15 +284,19 @@ Partial Public Class frmContactPro
     End Sub
 
     ''' <summary>
-    ''' Matches by name only, with no category filter, and takes the first row returned. Returns -1
-    ''' when there is none.
+    ''' Matches by name, taking the current category's list first, else the first list of that name
+    ''' in another category (the schedule's list is one for all categories). Returns -1 when there
+    ''' is none.
     ''' </summary>
     Public Function Contact_List_Helper_GetContactListId(ByVal sContactListName As String) As Long
         Dim sSql As String
         Contact_List_Helper_GetContactListId = -1
 
-        sSql = "SELECT iContactListId FROM tblContactList WHERE sContactListName = '" & Replace(sContactListName, "'", "''") & "'"
+        sSql = "SELECT iContactListId FROM tblContactList WHERE sContactListName = '" & Replace(sContactListName, "'", "''") & "' ORDER BY IIf(iCategoryId = ?, 0, 1)"
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iCurCategoryId)
         Db_Data_Execute("Select", sSql)
+        cmCategory.Parameters.Clear()
         If mDb.dtQuery.Rows.Count > 0 Then
             Contact_List_Helper_GetContactListId = mDb.dtQuery.Rows(0)("iContactListId")
         End If
@@ -459,7 +463,7 @@ Partial Public Class frmContactPro
             ElseIf Contact_Contact_Interface_cmbCommandContactContact_Get() = "Clear" Then
                 Contact_Contact_Logic_Clear()
             ElseIf Contact_Contact_Interface_cmbCommandContactContact_Get() = "Refresh" Then
-                Contact_Contact_Logic_Clear()
+                Contact_Contact_Process_Fill()
             End If
 
             ' The status option list is rebuilt after every non-empty command.
@@ -501,7 +505,7 @@ Partial Public Class frmContactPro
 
     '----------------------------------------- Url --------------------------------------
     Public Sub Contact_Contact_Process_Go(ByVal sUrl As String)
-        System.Diagnostics.Process.Start("http://" & sUrl)
+        System.Diagnostics.Process.Start(FindContact_View_Helper_GetWebAddress(sUrl))
     End Sub
     Public Sub Contact_Contact_Logic_Add()
         If Not Contact_Contact_Helper_IsValid() Then Exit Sub

@@ -56,12 +56,17 @@ Partial Public Class frmContactPro
                 End If
 
                 'Insert To Category
-                sSql = "INSERT INTO tblContact(iCategoryId, iContactListId,sUrl,sGender,sUsedStatus,iAlexa) " _
+                sSql = "INSERT INTO tblContact(iCategoryId, iContactListId,sUrl,sGender,sUsedStatus,iAlexa,sKeyword,sSearchEngine,iPage,sNote,dAlexaUpdated) " _
                 & "VALUES(" & iCategoryId & "," & iContactListId & ",'" & Convert.ToString(dgContact.Rows(i).Cells("sUrl").Value).Replace("'", "''") & "','" & Convert.ToString(dgContact.Rows(i).Cells("sGender").Value).Replace("'", "''") _
-                & "','" & Convert.ToString(dgContact.Rows(i).Cells("sUsedStatus").Value).Replace("'", "''") & "'," & iAlexa & ")"
+                & "','" & Convert.ToString(dgContact.Rows(i).Cells("sUsedStatus").Value).Replace("'", "''") & "'," & iAlexa & ",?,?,?,?,?)"
+                cmCategory.Parameters.Clear()
+                For Each sColumn As String In {"sKeyword", "sSearchEngine", "iPage", "sNote", "dAlexaUpdated"}
+                    cmCategory.Parameters.AddWithValue("?", dgContact.Rows(i).Cells(sColumn).Value)
+                Next
                 ' The copy is inserted before the original is deleted, so the moved row gets a new
                 ' iContactId.
                 Db_Data_Execute("Insert", sSql)
+                cmCategory.Parameters.Clear()
 
                 'Delete From Current Category
                 sSql = "DELETE FROM tblContact WHERE iContactId = " & dgContact.Rows(i).Cells("iContactId").Value
@@ -245,7 +250,7 @@ Partial Public Class frmContactPro
     End Sub
 
     Public Sub Contact_Command_OpenUrlInBrowser_Process_Go(ByVal sUrl As String)
-        Process.Start("http://" & sUrl)
+        Process.Start(FindContact_View_Helper_GetWebAddress(sUrl))
     End Sub
 
     Public Function Contact_Command_OpenUrlInBrowser_Helper_IsValid() As Boolean
@@ -419,11 +424,13 @@ Partial Public Class frmContactPro
     End Sub
 
     Public Sub Contact_Command_DeleteDuplicate_Process_DeleteDuplicate()
-        ' Within each sUrl group, across all lists, only the highest iContactId survives, and
-        ' deletion is limited to the current list. A URL here is therefore removed if any list
-        ' holds a later row with the same URL.
-        Dim sSql As String = "DELETE * FROM tblContact WHERE iContactId NOT IN ( SELECT MAX(iContactId) FROM tblContact GROUP BY sUrl) AND iContactListId = " & iCurContactListId
+        ' Within each sUrl group of the current list only the highest iContactId survives, so the
+        ' same URL in another list is left alone.
+        Dim sSql As String = "DELETE * FROM tblContact WHERE iContactId NOT IN ( SELECT MAX(iContactId) FROM tblContact WHERE iContactListId = ? GROUP BY sUrl) AND iContactListId = " & iCurContactListId
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iCurContactListId)
         Db_Data_Execute("Delete", sSql)
+        cmCategory.Parameters.Clear()
     End Sub
 
     Private Sub btnMoveUrl_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -470,7 +477,7 @@ Partial Public Class frmContactPro
             ' added.
             If dgContact.Rows(i).Cells("bSelected").Value = False Then
                 lCount = lCount + 1
-                If lCount <= Contact_Command_Interface_cmbValue1UrlList_Get() Then
+                If lCount <= Val(Contact_Command_Interface_cmbValue1UrlList_Get()) Then
                     dgContact.Rows(i).Cells("bSelected").Value = True
                 End If
             End If
@@ -548,13 +555,13 @@ Partial Public Class frmContactPro
                 If IsDBNull(dgContact.Rows(i).Cells("dAlexaUpdated").Value) Then
                     dAlexaUpdated = "1/1/2000"
                 Else
-                    dAlexaUpdated = dgContact.Rows(i).Cells("dAlexaUpdated").Value
+                    dAlexaUpdated = CDate(dgContact.Rows(i).Cells("dAlexaUpdated").Value).ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture)
                 End If
                 'dAlexaUpdated
                 If IsDBNull(dgContact.Rows(i).Cells("dAlexaUpdated").Value) Then
                     dAlexaUpdated = "1/1/2000"
                 Else
-                    dAlexaUpdated = dgContact.Rows(i).Cells("dAlexaUpdated").Value
+                    dAlexaUpdated = CDate(dgContact.Rows(i).Cells("dAlexaUpdated").Value).ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture)
                 End If
                 sSql = "INSERT INTO tblContact(iCategoryId,iContactListId,sUrl,sKeyword,sSearchEngine,iPage,sNote,iAlexa,dAlexaUpdated,sUsedStatus)" _
                  & " VALUES(" & iCurCategoryId _

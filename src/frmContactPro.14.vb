@@ -610,11 +610,11 @@ Partial Public Class frmContactPro
 
     Sub FindContact_FindTarget_Process_Iterate()
         Try
-            ' The grand index counts across all batches; iCurIndexFindTarget counts within the
-            ' current batch.
-            iCurrentGrandIndexFindTarget += 1
             iCurIndexFindTarget = iCurIndexFindTarget + 1
             If iCurIndexFindTarget < asLinks.Length Then
+                ' The grand index counts across all batches; iCurIndexFindTarget counts within the
+                ' current batch.
+                iCurrentGrandIndexFindTarget += 1
                 ' The row is marked before the page loads, so a site that never completes is not
                 ' picked up again as 'New'.
                 FindContact_FindTarget_Process_UpdateUsedStatus("Not-Found")

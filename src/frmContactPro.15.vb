@@ -305,7 +305,7 @@ Partial Public Class frmContactPro
         For i = 0 To wbGetSER.Document.Links.Count - 1
 
             sLinkValue = wbGetSER.Document.Links(i).GetAttribute("href").ToString.Replace("'", "")
-            sLinkValue.Trim()
+            sLinkValue = sLinkValue.Trim()
 
             bValid = True
             If sGetSERMode = "Research" Then
@@ -337,12 +337,14 @@ Partial Public Class frmContactPro
 
                     ' Whether the link contains the criterion is compared with bExcludeCriteria.
                     ' The two Exclude modes reject links that contain it, and the other modes
-                    ' reject links that lack it. A kept link has the criterion text removed.
+                    ' reject links that lack it. A kept link has the criterion text removed; in Include -
+                    ' Text mode it is kept only if its text passed above.
                     If sLinkValue.Contains(asCriteria(0)) = bExcludeCriteria Then
                         bValid = False
 
                     Else
                         sLinkValue = sLinkValue.Replace(asCriteria(0), "")
+                        If sGetSERMode <> "Scrape - Get Link Value - Include - Text" Then bValid = True
                     End If
                 ElseIf asCriteria.Length = 2 Then
                     ' A "start|end" criterion keeps only the text between the two markers, and an
@@ -354,7 +356,8 @@ Partial Public Class frmContactPro
                     Else
                         iStart = 0
                     End If
-                    iFinish = sLinkValue.IndexOf(asCriteria(1))
+                    ' The end marker is looked for after the start marker.
+                    iFinish = If(iStart > -1, sLinkValue.IndexOf(asCriteria(1), CInt(iStart + asCriteria(0).Length)), -1)
 
                     If iStart > -1 And iFinish > -1 Then
                         bValid = True
@@ -366,7 +369,7 @@ Partial Public Class frmContactPro
                 If bValid Then
                     If sGetSERMode = "Scrape - Get Link Text" Or sGetSERMode = "Scrape - Get Link Text - Exclude" Then
                         sLinkValue = wbGetSER.Document.Links(i).InnerText & ""
-                        sLinkValue.Trim()
+                        sLinkValue = sLinkValue.Trim()
                     End If
                 End If
             End If
@@ -378,6 +381,7 @@ Partial Public Class frmContactPro
                     sGetSERMode = "Scrape" Or _
                         sGetSERMode = "Scrape - Get Link Text" Or _
                         sGetSERMode = "Scrape - Get Link Value" Or _
+                        sGetSERMode = "Scrape - Get Link Value - Include - Text" Or _
                         sGetSERMode = "Scrape - Get Link Text - Exclude" Or _
                         sGetSERMode = "Scrape - Get Link Value - Exclude" Then
 
@@ -410,6 +414,7 @@ Partial Public Class frmContactPro
                         ElseIf sGetSERMode = "Scrape" Or _
                                 sGetSERMode = "Scrape - Get Link Value" Or _
                                 sGetSERMode = "Scrape - Get Link Text" Or _
+                                sGetSERMode = "Scrape - Get Link Value - Include - Text" Or _
                                 sGetSERMode = "Scrape - Get Link Value - Exclude" Or _
                                 sGetSERMode = "Scrape - Get Link Text - Exclude" Then
 

@@ -242,7 +242,9 @@ Partial Public Class frmContactPro
 
 #Region "Grid"
     Private Sub dgFindContact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ' Stores the clicked row's index and id before FindContact_Process_FillFromGrid runs.
+        ' Stores the clicked row's index and id before FindContact_Process_FillFromGrid runs. A
+        ' grid with no current row has nothing to store.
+        If dgFindContact.CurrentRow Is Nothing Then Exit Sub
         lCurRow = dgFindContact.CurrentRow.Index
         lCurFindContactId = dgFindContact.CurrentRow.Cells("iFindContactId").Value
         FindContact_Process_FillFromGrid()
@@ -458,13 +460,9 @@ Partial Public Class frmContactPro
         If Not wbGetSER.Document Is Nothing Then
             Dim wb As WebBrowser = wbGetSER
             Dim nodes As HtmlElementCollection = wb.Document.GetElementsByTagName("a")
-            MsgBox(nodes.Count)
             For Each element As HtmlElement In nodes
                 Dim liString As String = element.GetAttribute("href")
                 Dim classValue As String = element.GetAttribute("class")
-                If liString.ToLower.Contains("web") Then
-                    MsgBox(element.OuterHtml)
-                End If
                 If Not liString Is Nothing And liString.Length <> 0 Then
                     If liString.ToLower.Equals("description") Then
                         Dim value As String = element.GetAttribute("content")
@@ -559,17 +557,19 @@ Partial Public Class frmContactPro
     End Sub
 
     Private Sub btnViewNext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Advances before opening, so each click opens the row after the one last shown.
+        ' Advances before opening, so each click opens the row after the one last shown. Past the
+        ' last row nothing more opens.
+        If lIndexView + 1 >= dgFindContact.Rows.Count Then Exit Sub
         lIndexView += 1
         FindContact_View_Process_ViewNext()
     End Sub
 
     Public Sub FindContact_View_Process_ViewUrl()
-        Diagnostics.Process.Start("http://" & dgFindContact.CurrentRow.Cells("sUrl").Value)
+        Diagnostics.Process.Start(FindContact_View_Helper_GetWebAddress(Convert.ToString(dgFindContact.CurrentRow.Cells("sUrl").Value)))
     End Sub
 
     Public Sub FindContact_View_Process_Navigate(ByVal sUrl As String)
-        Diagnostics.Process.Start("http://" & sUrl)
+        Diagnostics.Process.Start(FindContact_View_Helper_GetWebAddress(sUrl))
     End Sub
 
     Public Sub FindContact_View_Process_ViewNext()

@@ -68,9 +68,9 @@ Partial Public Class frmContactPro
                     sSql = "SELECT * FROM tblFindContactFormField WHERE iFindContactFormId = " & dtFindContactForm.Rows(ii)("iFindContactFormId")
                     Call mDb.Db_Data_Execute2("Select", sSql, dtFindContactFormField)
                     For iii = 0 To dtFindContactFormField.Rows.Count - 1
-                        ' A field whose value cell holds Nothing is stored as an empty string.
+                        ' A field whose value is NULL is stored as an empty string.
                         sFieldValue = ""
-                        If IsNothing(dtFindContactFormField.Rows(iii)("sFieldValue")) = False Then
+                        If IsDBNull(dtFindContactFormField.Rows(iii)("sFieldValue")) = False Then
                             sFieldValue = dtFindContactFormField.Rows(iii)("sFieldValue")
                         End If
                         sSql = "INSERT INTO tblContactFormField(iContactFormId,sFieldName,sFieldValue) VALUES(" & iTempContactFormId & ",'" & Helper_Sql_Text(dtFindContactFormField.Rows(iii)("sFieldName")) & "','" & Helper_Sql_Text(sFieldValue) & "')"
@@ -207,7 +207,7 @@ Partial Public Class frmContactPro
         ' Only ticked grid rows are moved.
         For i = 0 To dgFindContact.Rows.Count - 1
             If dgFindContact.Rows(i).Cells("bSelected").Value = True Then
-                sSql = "INSERT INTO tblKeyword(iCategoryId,iKeywordListId,sKeyword) VALUES(" & iCurCategoryId & "," & iTargetKeywordListId & ",'" & Helper_Sql_Text(dgContact.Rows(i).Cells("sKeyword").Value) & "')"
+                sSql = "INSERT INTO tblKeyword(iCategoryId,iKeywordListId,sKeyword) VALUES(" & iCurCategoryId & "," & iTargetKeywordListId & ",'" & Helper_Sql_Text(dgFindContact.Rows(i).Cells("sKeyword").Value) & "')"
                 Call Db_Data_Execute("Insert", sSql)
             End If
         Next

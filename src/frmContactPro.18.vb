@@ -90,7 +90,7 @@ Partial Public Class frmContactPro
         Dim sSql As String = "SELECT sUrl FROM tblContact_FormInfo_Login WHERE iIdLoginSubmitComment = " & iId
         Db_Data_Execute("Select", sSql)
         If dtQuery.Rows.Count > 0 Then
-            sName = dtQuery.Rows(0)("sName")
+            sName = dtQuery.Rows(0)("sUrl")
         End If
         Return sName
     End Function
@@ -310,7 +310,6 @@ Partial Public Class frmContactPro
 
         sCmd = "INSERT INTO tblContactForm(iContactListId,sUsedStatus,sUrl, sSubmitFormType, sSubmitValue)" _
             & " VALUES(?,'" & Replace(Contact_FormInfo_Interface_cmbStatusFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbUrlFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbSubmitTypeFormInfo_Get(), "'", "''") & "','" & Replace(Contact_FormInfo_Interface_cmbSubmitValue_Get(), "'", "''") & "')"
-        MsgBox(sCmd)
         cmCategory.Parameters.Clear()
         cmCategory.Parameters.AddWithValue("?", iCurContactListId)
         Db_Data_Execute("Insert", sCmd)
@@ -339,7 +338,7 @@ Partial Public Class frmContactPro
         End If
 
         sCmd = "UPDATE tblContactForm" _
-            & " SET sUrl = '" & Replace(Contact_FormInfo_Interface_cmbUrlFormInfo_Get(), "'", "''") & "',sSubmitFormType = '" & Replace(Contact_FormInfo_Interface_cmbSubmitTypeFormInfo_Get(), "'", "''") & "',sSubmitValue = '" & Replace(Contact_FormInfo_Interface_cmbSubmitValue_Get(), "'", "''") & "'," & sFieldUsedStatus & " = '" & Replace(sValue, "'", "''") & "', " & sFieldDateUsedStatus & " = #" & Now.Date.ToString & "#" _
+            & " SET sUrl = '" & Replace(Contact_FormInfo_Interface_cmbUrlFormInfo_Get(), "'", "''") & "',sSubmitFormType = '" & Replace(Contact_FormInfo_Interface_cmbSubmitTypeFormInfo_Get(), "'", "''") & "',sSubmitValue = '" & Replace(Contact_FormInfo_Interface_cmbSubmitValue_Get(), "'", "''") & "'," & sFieldUsedStatus & " = '" & Replace(sValue, "'", "''") & "', " & sFieldDateUsedStatus & " = #" & Now.Date.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture) & "#" _
             & " WHERE iContactFormId = " & iCurContactFormId
         Db_Data_Execute("Update", sCmd)
 
@@ -351,7 +350,7 @@ Partial Public Class frmContactPro
         If dtFormData.Rows.Count > 0 Then
             If IsDBNull(dtFormData.Rows(0)("oStartDate")) Then
                 sCmd = "UPDATE tblContactForm" _
-                    & " SET oStartDate = #" & Now.Date.ToString & "#" _
+                    & " SET oStartDate = #" & Now.Date.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture) & "#" _
                     & " WHERE iContactFormId = " & iCurContactFormId
 
                 Db_Data_Execute("Update", sCmd)
@@ -379,7 +378,7 @@ Partial Public Class frmContactPro
             sValue = Contact_FormInfo_Interface_cmbStatusFormInfo_Get()
         ElseIf sSourceUpdateStatus = "Test" Then
         End If
-        sSql = "UPDATE tblContactForm SET sUsedStatus = '" & Replace(sValue, "'", "''") & "', oTestDate = #" & Now.Date.ToString & "# WHERE iContactFormId = " & iCurContactFormId
+        sSql = "UPDATE tblContactForm SET sUsedStatus = '" & Replace(sValue, "'", "''") & "', oTestDate = #" & Now.Date.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture) & "# WHERE iContactFormId = " & iCurContactFormId
         Db_Data_Execute("Update", sSql)
     End Sub
     Public Sub Contact_FormInfo_Process_UpdateStatusOnline()

@@ -280,13 +280,14 @@ Partial Public Class frmContactPro
         Dim sFieldValue As String
 
         ' Each row maps a page element id (sFieldName) to an alias (sFieldValue). Rows whose
-        ' element id is not on the page are skipped without counting.
+        ' element id is not on the page are skipped without counting. A "[click]" row keeps the
+        ' element's own value, which the click sends.
         For i = 0 To dtFormField.Rows.Count - 1
             sField = dtFormField.Rows(i).Item("sFieldName")
             sFieldAlias = dtFormField.Rows(i).Item("sFieldValue")
             If Not IsNothing(wbFillForm.Document.GetElementById(sField)) Then
 
-                If IsNothing(wbFillForm.Document.GetElementById(sFieldAlias)) Then
+                If IsNothing(wbFillForm.Document.GetElementById(sFieldAlias)) AndAlso sFieldAlias <> "[click]" Then
                     ltNotFoundCount += 1
                     wbFillForm.Document.GetElementById(sField).SetAttribute("value", "Not Found ")
                 End If
@@ -350,7 +351,7 @@ Partial Public Class frmContactPro
         ElseIf sCurSubmitFormType = "By First Form " Or sCurSubmitFormType = "By Form First" Or sCurSubmitFormType = "Submit By Form - First" Then
 
 
-            If IsNothing(wbFillForm.Document.Forms.Item(0)) = False Then
+            If wbFillForm.Document.Forms.Count > 0 Then
                 wbFillForm.Document.Forms.Item(0).InvokeMember("submit")
                 Return True
 

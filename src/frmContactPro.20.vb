@@ -117,9 +117,9 @@ Partial Public Class frmContactPro
 #Region " Command Output  "
 
     ''' <summary>
-    ''' MultilineChanged fires when the Multiline property changes, not when the text is edited.
+    ''' The line count follows every change of the text.
     ''' </summary>
-    Private Sub txtOutputInput_MultilineChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtOutputInput.MultilineChanged
+    Private Sub txtOutputInput_MultilineChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtOutputInput.TextChanged
         OutputInput_Interface_lblLineOutputInput_Fill()
     End Sub
 
@@ -298,8 +298,8 @@ Partial Public Class frmContactPro
     End Sub
 
     Public Sub OutputInputImport_Logic_Copy()
-        ' Clipboard.SetText rejects an empty string, so this needs a non-empty output box.
-        Clipboard.SetText(OutputInput_Interface_txtOutputInput_Get)
+        ' Clipboard.SetText rejects an empty string, so an empty output box copies nothing.
+        If OutputInput_Interface_txtOutputInput_Get() <> "" Then Clipboard.SetText(OutputInput_Interface_txtOutputInput_Get)
     End Sub
 
     ''' <summary>
@@ -430,9 +430,9 @@ Partial Public Class frmContactPro
         modCommon.Array_Clear(asNew)
 
         For k As Integer = 0 To asRootUrlList.Length - 1
-            ' Entries are added only when the command text is exactly "Keyword List" or "Url
-            ' List", untrimmed. Any other command leaves asNew empty and shows "No New Result".
-            If cmbCommandOutput.Text = "Keyword List" Then
+            ' Entries are added only when the command text is exactly "Import To Keyword List" or
+            ' "Url List", untrimmed. Any other command leaves asNew empty and shows "No New Result".
+            If cmbCommandOutput.Text = "Import To Keyword List" Then
                 If Not Keyword_Keyword_Helper_IsKeywordAvailable(asRootUrlList(k).Trim) Then
                     modCommon.Array_Add(asNew, asRootUrlList(k))
                 End If

@@ -42,7 +42,7 @@ Partial Public Class frmContactPro
         '-----------------------------------
         If cnImport.State = ConnectionState.Open Then
             ' Opening an OleDbConnection that is already open throws, so a connection left open by
-            ' the previous import is closed first. This sub does not close it again at the end.
+            ' an import that failed is closed first. A finished import closes it at the end.
             cnImport.Close()
         End If
 
@@ -94,23 +94,23 @@ Partial Public Class frmContactPro
             '------------------------------------
             If IsDBNull(dtImport.Rows(lIndexImport)("dLastUpdatedGoogle")) Then
                 ' A null date becomes 1/1/2000 so the #...# date literal is never empty, and
-                ' 1/1/2000 reads the same whether month or day comes first. Non-null dates come
-                ' from ToString, which uses the current culture's date format.
+                ' 1/1/2000 reads the same whether month or day comes first. Non-null dates are
+                ' written month first, as the literal reads them, whatever the machine's culture.
                 dGoogle = "1/1/2000"
             Else
-                dGoogle = dtImport.Rows(lIndexImport)("dLastUpdatedGoogle").ToString
+                dGoogle = CDate(dtImport.Rows(lIndexImport)("dLastUpdatedGoogle")).ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture)
             End If
 
             If IsDBNull(dtImport.Rows(lIndexImport)("dLastUpdatedYahoo")) Then
                 dYahoo = "1/1/2000"
             Else
-                dYahoo = dtImport.Rows(lIndexImport)("dLastUpdatedYahoo").ToString
+                dYahoo = CDate(dtImport.Rows(lIndexImport)("dLastUpdatedYahoo")).ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture)
             End If
 
             If IsDBNull(dtImport.Rows(lIndexImport)("dLastUpdatedBing")) Then
                 dBing = "1/1/2000"
             Else
-                dBing = dtImport.Rows(lIndexImport)("dLastUpdatedBing").ToString
+                dBing = CDate(dtImport.Rows(lIndexImport)("dLastUpdatedBing")).ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture)
             End If
 
             ' // Checking if Keyword Available or not 
@@ -170,9 +170,10 @@ Partial Public Class frmContactPro
                             "sUsedStatus = 'New' " & _
                             "WHERE iCategoryId = " & dtImport.Rows(lIndexImport)("iCategoryId") & " AND " & _
                             "iKeywordListId = " & dtImport.Rows(lIndexImport)("iKeywordListId") & " AND " & _
-                            "iKeywordId = " & dtImport.Rows(lIndexImport)("iKeywordId")
+                            "iKeywordId = " & dtQuery.Rows(0)("iKeywordId")
 
-                ' The existing row is set back to 'New' as well, so an updated keyword is picked
+                ' The row updated is the one FunctionImport_Helper_IsKeywordAvailable found (its id is
+                ' still in dtQuery). The existing row is set back to 'New' as well, so an updated keyword is picked
                 ' up by later sUsedStatus = 'New' selects just like an inserted one.
                 Call Db_Data_Execute("Update", sSql)
 
@@ -194,6 +195,7 @@ Partial Public Class frmContactPro
         cmImport2.CommandText = sSql
         daImport2.SelectCommand = cmImport2
         daImport2.SelectCommand.ExecuteNonQuery()
+        dtImport2.Clear()
         daImport2.Fill(dtImport2)
 
         ' // Handle the dtImport Data
@@ -217,11 +219,11 @@ Partial Public Class frmContactPro
             If IsDBNull(dtImport2.Rows(lIndexImport2)("dAlexaUpdated")) Then
                 dAlexa = "1/1/2000"
             Else
-                dAlexa = dtImport2.Rows(lIndexImport2)("dAlexaUpdated").ToString
+                dAlexa = CDate(dtImport2.Rows(lIndexImport2)("dAlexaUpdated")).ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture)
             End If
 
             ' A contact counts as present when the trimmed sUrl matches within the same list and
-            ' category, while the UPDATE below picks the row by iContactId. The Trim in the
+            ' category, and the UPDATE below picks that matched row by its iContactId. The Trim in the
             ' helper, the INSERT and the UPDATE must stay alike, or a URL with stray spaces is not
             ' matched and gets inserted again.
             If FunctionImport_Helper_IsUrlAvailable() = False Then
@@ -238,6 +240,8 @@ Partial Public Class frmContactPro
                          "sGender," & _
                          "sSearchEngine," & _
                          "sNote," & _
+                         "iAlexa," & _
+                         "dAlexaUpdated," & _
                          "sUsedStatus" & _
                      ")" & _
                      " VALUES" & _
@@ -248,12 +252,15 @@ Partial Public Class frmContactPro
                          dtImport2.Rows(lIndexImport2)("sType").ToString.Trim.Replace("'", "''") & "','" & _
                          dtImport2.Rows(lIndexImport2)("sGender").ToString.Trim.Replace("'", "''") & "','" & _
                          dtImport2.Rows(lIndexImport2)("sSearchEngine").ToString.Replace("'", "''") & "','" & _
-                         dtImport2.Rows(lIndexImport2)("sNote").ToString.Replace("'", "''") & "','" & _
+                         dtImport2.Rows(lIndexImport2)("sNote").ToString.Replace("'", "''") & "'," & _
+                         "?,?,'" & _
                          "New" & _
                      "')"
-                ' The INSERT writes neither iAlexa nor dAlexaUpdated; only the UPDATE branch
-                ' copies them from the source row.
+                cmCategory.Parameters.Clear()
+                cmCategory.Parameters.AddWithValue("?", CLng(sAlexa))
+                cmCategory.Parameters.AddWithValue("?", If(IsDBNull(dtImport2.Rows(lIndexImport2)("dAlexaUpdated")), #1/1/2000#, dtImport2.Rows(lIndexImport2)("dAlexaUpdated")))
                 Call Db_Data_Execute("Insert", sSql)
+                cmCategory.Parameters.Clear()
 
             Else
 
@@ -271,13 +278,14 @@ Partial Public Class frmContactPro
                            "sUsedStatus = 'New' " & _
                            "WHERE iCategoryId = " & dtImport2.Rows(lIndexImport2)("iCategoryId") & " AND " & _
                            "iContactListId = " & dtImport2.Rows(lIndexImport2)("iContactListId") & " AND " & _
-                           "iContactId = " & dtImport2.Rows(lIndexImport2)("iContactId")
+                           "iContactId = " & dtQuery.Rows(0)("iContactId")
                 ' As with keywords, an updated contact is marked 'New' again.
                 Call Db_Data_Execute("Update", sSql)
 
             End If
 
         Next lIndexImport2
+        cnImport.Close()
 
     End Sub
 #End Region

@@ -115,7 +115,6 @@ Partial Public Class frmContactPro
         Dim sSql As String
 
         sSql = "UPDATE tblKeywordList SET sKeywordListName = ? WHERE iKeywordListId = " & iCurKeywordListId
-        MsgBox(sSql)
         cmCategory.Parameters.Clear()
         cmCategory.Parameters.AddWithValue("?", Keyword_List_Interface_cmbKeyword_List_Get())
         Db_Data_Execute("Update", sSql)

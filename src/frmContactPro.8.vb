@@ -180,8 +180,8 @@ Partial Public Class frmContactPro
             End If
 
             If iCurCategoryIdBookmark > -1 Then
-                sCurCategoryBookmark = Category_Helper_GetCategoryNameFromId(iCurCountryIdBookmark)
-                iCurCountryId = iCurCountryIdBookmark
+                sCurCategoryBookmark = Category_Helper_GetCategoryNameFromId(iCurCategoryIdBookmark)
+                iCurCategoryId = iCurCategoryIdBookmark
                 Category_Process_GoToCategory(Category_Helper_GetCategoryNameFromId(iCurCategoryIdBookmark))
                 Category_Process_Fill()
             Else
@@ -636,7 +636,7 @@ Partial Public Class frmContactPro
 
     Public Sub Country_Edit_Process_MoveCategory()
         Dim lCountryId As Long = Country_Helper_GetCountryId(Country_Interface_CmbCountry_Get())
-        Dim sQuery As String = "UPDATE tblCountry SET iCountryId = " & lCountryId & " WHERE iCountryId = " & iCurCountryId
+        Dim sQuery As String = "UPDATE tblCategory SET iCountryId = " & lCountryId & " WHERE iCountryId = " & iCurCountryId
         Db_Data_Execute("Update", sQuery)
     End Sub
 

@@ -47,9 +47,9 @@ Partial Public Class frmContactPro
     Sub Keyword_Keyword_Process_FillNote()
         If Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Import Report" Then
             Keyword_Keyword_Interface_lblNoteKeywordMain_Fill("[Select Report]")
-        ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Filter Result - Result - By Like" Then
+        ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Filter Result - By Like" Then
             Keyword_Keyword_Interface_lblNoteKeywordMain_Fill("[Enter Phrase]")
-        ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Filter Result - Result - By Not Like" Then
+        ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Filter Result - By Not Like" Then
             Keyword_Keyword_Interface_lblNoteKeywordMain_Fill("[Enter Phrase]")
         ElseIf Keyword_Command_Interface_cmbCommandKeywordCommand_Get = "Filter Result - By Volume - >=" Then
             Keyword_Keyword_Interface_lblNoteKeywordMain_Fill("[Enter Or Select Amount]")
@@ -98,9 +98,12 @@ Partial Public Class frmContactPro
     Sub Keyword_Keyword_Process_DeleteAll()
         Dim sSql As String
 
-        ' Matches on the list id alone, with no category condition.
-        sSql = "DELETE FROM tblKeyword WHERE iKeywordListId = " + CStr(iCurKeywordListId)
+        ' Matches the rows the grid shows: the list in the current category.
+        sSql = "DELETE FROM tblKeyword WHERE iKeywordListId = " + CStr(iCurKeywordListId) + " AND iCategoryId = ?"
+        cmCategory.Parameters.Clear()
+        cmCategory.Parameters.AddWithValue("?", iCurCategoryId)
         Db_Data_Execute("Delete", sSql)
+        cmCategory.Parameters.Clear()
 
     End Sub
     Sub Keyword_Keyword_Process_DeleteSelected()
@@ -299,7 +302,7 @@ Partial Public Class frmContactPro
         Dim lKeywordListId As Long
         lKeywordListId = Keyword_Keyword_Helper_GetKeywordListId(Contact_List_Interface_cmbContactListName_Get())
         Dim sSql As String
-        sSql = "UPDATE tblKeyword SET iContactListId = " + CStr(lKeywordListId) + " WHERE iKeywordId = " + CStr(lCurKeywordsId)
+        sSql = "UPDATE tblKeyword SET iKeywordListId = " + CStr(lKeywordListId) + " WHERE iKeywordId = " + CStr(lCurKeywordsId)
         Db_Data_Execute("Update", sSql)
     End Sub
 

@@ -102,7 +102,7 @@ Module mDb
 
     Public Function Db_GetDataString2(ByVal iIndex As Long, ByVal sSql As String, ByVal sField As String) As String
 
-        If Db_Data_ExecuteIsAvailable("Select", sSql) Then
+        If Db_Data_ExecuteIsAvailable("Select", sSql) AndAlso Not IsDBNull(dtQuery.Rows(iIndex)(sField)) Then
             Db_GetDataString2 = dtQuery.Rows(iIndex)(sField)
         End If
 

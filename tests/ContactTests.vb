@@ -80,6 +80,24 @@ Public Class ContactTests
               End Sub)
     End Sub
 
+    ' A list name used in another category too: the current category's list gets the contacts.
+    <Fact>
+    Public Sub ListNameOfAnotherCategoryKeepsItsContacts()
+        RunUi(Sub()
+                  Using oAnswer As New MessageBoxAnswerer
+                      Dim m = StartMain("1, 'a.com', '', 0, 0")
+                      m.cmbNameCategory.Text = "Bakers"
+                      Go(m.cmbCategoryEdit, "Add", m.btnGoCategoryEdit)
+                      m.cmbContactListName.Text = "Leads"
+                      Go(m.cmbCommandContactList, "Add", m.btnGoContactList)
+                      m.txtUrlContactContact.Text = "bread.com"
+                      Go(m.cmbCommandContactContact, "Add", m.btnGoContactContact)
+                      Assert.Equal("bread.com", GridUrls(m))
+                      Assert.Equal("a.com", Urls("iContactListId = 1"))
+                  End Using
+              End Sub)
+    End Sub
+
     <Fact>
     Public Sub ContactsAreAddedEditedAndTicked()
         RunUi(Sub()
@@ -180,7 +198,10 @@ Public Class ContactTests
     Public Sub ContactCommandsWorkOnTheTickedRows()
         RunUi(Sub()
                   Using oAnswer As New MessageBoxAnswerer
-                      Dim m = StartMain("1, 'www.a.com/contact', '', 5, 0", "1, 'b.com', 'New', NULL, 0", "1, 'c.com', '', 7, 0", "1, 'c.com', '', 7, 0")
+                      Dim m = StartMain("1, 'www.a.com/contact', '', 5, 0", "1, 'b.com', 'New', NULL, 0", "1, 'c.com', '', 7, 0", "1, 'c.com', '', 7, 0", "9, 'b.com', '', 0, 0")
+                      ' A day-first culture: the rank date of b.com (5 December) is moved unchanged.
+                      Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+                      Sql("UPDATE tblContact SET dAlexaUpdated = '2026-12-05 00:00:00' WHERE sUrl = 'b.com'")
                       Go(m.cmbCommandContactCommand, "Navigate - Url", m.btnGoContactCommand)
                       Assert.Contains("Please Choose A Row", oAnswer.Messages)
                       m.cmbContactListName.SelectedItem = "Leads"
@@ -194,6 +215,8 @@ Public Class ContactTests
                       Assert.Equal("a.com,b.com,c.com", GridUrls(m))
 
                       m.cmbCommandContactCommand.SelectedItem = "Select"
+                      m.btnGoContactCommand.PerformClick()
+                      Assert.Equal("a.com", Urls("bSelected"))
                       m.cmbValue1ContactCommand.SelectedItem = "1"
                       m.btnGoContactCommand.PerformClick()
                       Go(m.cmbCommandContactCommand, "Send Result To Output - New", m.btnGoContactCommand)
@@ -206,6 +229,7 @@ Public Class ContactTests
                       m.btnGoContactCommand.PerformClick()
                       Assert.Equal("c.com", GridUrls(m))
                       Assert.Equal("a.com,b.com", Urls("iContactListId = (SELECT iContactListId FROM tblContactList WHERE sContactListName = 'Picked')"))
+                      Assert.Equal(#12/5/2026#, CDate(Sql("SELECT dAlexaUpdated FROM tblContact WHERE sUrl = 'b.com' AND iContactListId <> 9").Rows(0)(0)))
                       Assert.Contains("Picked", m.cmbContactListName.Items.Cast(Of String))
 
                       ClickCell(m.dgContact, 0, "bSelected", "OnCellContentClick")
@@ -287,19 +311,22 @@ Public Class ContactTests
     End Sub
 
     ' The chosen contact's address, or its site's, goes to the default browser (stubs/bin/xdg-open
-    ' records it in ~/xdg-open.log).
+    ' records it in ~/xdg-open.log). An address stored with its scheme opens as it is.
     <Theory>
-    <InlineData("Navigate - Url", "http://www.beta.com/contact/us")>
-    <InlineData("Navigate - Base Url", "http://www.beta.com")>
-    <InlineData("Open In Browser - Url", "http://www.beta.com/contact/us")>
-    <InlineData("Open In Browser - Base", "http://www.beta.com")>
-    <InlineData("Double Click", "http://www.beta.com/contact/us")>
-    Public Sub UrlCommandsOpenTheContactInTheBrowser(ByVal sCommand As String, ByVal sOpened As String)
+    <InlineData("Navigate - Url", "www.beta.com/contact/us", "http://www.beta.com/contact/us")>
+    <InlineData("Navigate - Base Url", "www.beta.com/contact/us", "http://www.beta.com")>
+    <InlineData("Open In Browser - Url", "www.beta.com/contact/us", "http://www.beta.com/contact/us")>
+    <InlineData("Open In Browser - Base", "www.beta.com/contact/us", "http://www.beta.com")>
+    <InlineData("Double Click", "www.beta.com/contact/us", "http://www.beta.com/contact/us")>
+    <InlineData("Navigate - Url", "https://beta.com/contact", "https://beta.com/contact")>
+    <InlineData("Open In Browser - Url", "http://beta.com/contact", "http://beta.com/contact")>
+    <InlineData("Double Click", "http://beta.com/contact", "http://beta.com/contact")>
+    Public Sub UrlCommandsOpenTheContactInTheBrowser(ByVal sCommand As String, ByVal sStored As String, ByVal sOpened As String)
         Dim sLog As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "xdg-open.log")
         IO.File.Delete(sLog)
         RunUi(Sub()
                   Using oAnswer As New MessageBoxAnswerer
-                      Dim m = StartMain("1, 'www.beta.com/contact/us', '', 0, 0")
+                      Dim m = StartMain("1, '" & sStored & "', '', 0, 0")
                       m.cmbContactListName.SelectedItem = "Leads"
                       ClickCell(m.dgContact, 0, "sUrl")
                       If sCommand = "Double Click" Then

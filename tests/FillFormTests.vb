@@ -80,18 +80,34 @@ Public Class FillFormTests
     End Sub
 
     <Theory>
-    <InlineData("Submit By Form - Name", " Form Name Not Found")>
-    <InlineData("Submit By Form - Action", " Form Action Not Found")>
-    <InlineData("Submit By Button - Name", "Submit Button Name Not Found")>
-    Public Sub TestTellsWhatItCouldNotSubmit(ByVal sType As String, ByVal sStatus As String)
+    <InlineData(HARBOUR, "Submit By Form - Name", " Form Name Not Found")>
+    <InlineData(HARBOUR, "Submit By Form - Action", " Form Action Not Found")>
+    <InlineData(HARBOUR, "Submit By Button - Name", "Submit Button Name Not Found")>
+    <InlineData("http://www.harbourplumbing.example/index.html", "Submit By Form - First", " First Form Not Found")>
+    Public Sub TestTellsWhatItCouldNotSubmit(ByVal sUrl As String, ByVal sType As String, ByVal sStatus As String)
         SetUp()
-        AddForm(HARBOUR, sType, "nothing-like-it", "name=[name]")
+        AddForm(sUrl, sType, "nothing-like-it", "name=[name]")
         RunUi(Sub()
                   Using oAnswer As New MessageBoxAnswerer
                       Dim m = OpenFillForm()
                       RunCommand(m, "Test")
                       Assert.True(WaitFor(Function() m.lblStatusFillForm.Text = sStatus))
                       Assert.Empty(Posts())
+                  End Using
+              End Sub)
+    End Sub
+
+    ' A field mapped to [click] is clicked and sends its own value.
+    <Fact>
+    Public Sub ClickedFieldSendsItsOwnValue()
+        SetUp()
+        AddForm("http://www.brightsmiledental.example/contact.html", "Submit By Button - Name", "book", "newpatient_yes=[click]")
+        RunUi(Sub()
+                  Using oAnswer As New MessageBoxAnswerer
+                      Dim m = OpenFillForm()
+                      RunCommand(m, "Test")
+                      Assert.True(WaitFor(Function() Posts().Length = 1))
+                      Assert.Contains("newpatient=yes", Posts()(0))
                   End Using
               End Sub)
     End Sub

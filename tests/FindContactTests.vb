@@ -16,7 +16,7 @@ Public Class FindContactTests
         If bResults Then
             Sql("INSERT INTO tblFindContact(bSelected, sUrl, sKeyword, sSearchEngine, iPage, sUsedStatus) VALUES(1, 'harbourplumbing.example/contact.html', 'plumber', 'Google', 1, 'Found'), (1, 'citybakery.example/contact.html', 'cake', 'Yahoo', 2, 'Found'), (0, 'greenleafgardens.example/contactus.html', 'garden', 'Bing', 1, 'Found')")
             Sql("INSERT INTO tblFindContactForm(iFindContactId, sUrl, sFillFormType, sFormName, sSubmitFormType, sSubmitValue) VALUES(1, 'http://harbourplumbing.example/contact.html', 'By Name', 'enquiry', 'By Form Name', 'enquiry')")
-            Sql("INSERT INTO tblFindContactFormField(iFindContactFormId, sFieldName, sFieldValue) VALUES(1, 'name', '[name]'), (1, 'message', '[message]')")
+            Sql("INSERT INTO tblFindContactFormField(iFindContactFormId, sFieldName, sFieldValue) VALUES(1, 'name', '[name]'), (1, 'message', '[message]'), (1, 'phone', NULL)")
         End If
     End Sub
 
@@ -171,7 +171,7 @@ Public Class FindContactTests
     <Theory>
     <InlineData("Delete Result - Selected", "", "SELECT sUrl FROM tblFindContact", "greenleafgardens.example/contactus.html")>
     <InlineData("List Result - By Keyword", "", "grid", "cake garden plumber")>
-    <InlineData("Move Result To Contact List - All", "Found", "SELECT (SELECT count(*) FROM tblContact c JOIN tblContactList l ON l.iContactListId = c.iContactListId WHERE sContactListName = 'Found') || ' ' || (SELECT sSubmitValue || ' ' || sTestStatus FROM tblContactForm) || ' ' || (SELECT group_concat(sFieldValue) FROM tblContactFormField)", "3 enquiry New [name],[message]")>
+    <InlineData("Move Result To Contact List - All", "Found", "SELECT (SELECT count(*) FROM tblContact c JOIN tblContactList l ON l.iContactListId = c.iContactListId WHERE sContactListName = 'Found') || ' ' || (SELECT sSubmitValue || ' ' || sTestStatus FROM tblContactForm) || ' ' || (SELECT group_concat(sFieldValue) FROM tblContactFormField)", "3 enquiry New [name],[message],")>
     <InlineData("Move Result To Contact List - Selected", "Picked", "SELECT sUrl || ' ' || sKeyword || ' ' || sSearchEngine || ' ' || iPage FROM tblContact ORDER BY iContactId", "citybakery.example/contact.html cake Yahoo 2 harbourplumbing.example/contact.html plumber Google 1")>
     <InlineData("Send Result To Output - New|Send Result To Output - Add", "", "output", "citybakery.example/contact.html harbourplumbing.example/contact.html citybakery.example/contact.html harbourplumbing.example/contact.html")>
     <InlineData("Open In Browser - Base", "", "browser", "http://www.citybakery.example")>

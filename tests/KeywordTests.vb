@@ -124,9 +124,12 @@ Public Class KeywordTests
                  End Sub, sLists)
     End Sub
 
-    ' The report row says where keyword, volume and bid stand; the known keyword is skipped.
-    <Fact>
-    Public Sub ImportKeywordReadsTheReportFormat()
+    ' The report row says where keyword, volume and bid stand; the known keyword is skipped. A
+    ' report with no bid column stores no bid.
+    <Theory>
+    <InlineData("2", "pasta   ,fresh pasta 2 300 4,pasta salad bowl 3 0 2")>
+    <InlineData("NULL", "pasta   ,fresh pasta 2 300 0,pasta salad bowl 3 0 0")>
+    Public Sub ImportKeywordReadsTheReportFormat(ByVal sBidColumn As String, ByVal sStored As String)
         Dim sFile As String = IO.Path.GetTempFileName()
         IO.File.WriteAllText(sFile, "Keyword|Volume|Bid~fresh pasta|300|4~pasta|90|~pasta salad bowl||2".Replace("|", vbTab).Replace("~", vbCrLf))
         WithMain(Sub(m, a)
@@ -138,8 +141,8 @@ Public Class KeywordTests
                      m.cmbValue1KeywordCommand.Text = "Planner"
                      m.btnGoKeywordCommand.PerformClick()
                      Assert.Equal("pasta,fresh pasta,pasta salad bowl", Shown(m))
-                     Assert.Equal("pasta   ,fresh pasta 2 300 4,pasta salad bowl 3 0 2", Ids("SELECT printf('%s %s %s %s', sKeyword, iLength, iVolume, iBid) FROM tblKeyword WHERE iKeywordListId = 2"))
-                 End Sub, sLists & "; INSERT INTO tblSettingReport(sName, iKeywordColumn, iVolumeColumn, iBidColumn, iStartRow) VALUES('Planner', 0, 1, 2, 2)")
+                     Assert.Equal(sStored, Ids("SELECT printf('%s %s %s %s', sKeyword, iLength, iVolume, iBid) FROM tblKeyword WHERE iKeywordListId = 2"))
+                 End Sub, sLists & "; INSERT INTO tblSettingReport(sName, iKeywordColumn, iVolumeColumn, iBidColumn, iStartRow) VALUES('Planner', 0, 1, " & sBidColumn & ", 2)")
     End Sub
 
     <Theory>
@@ -193,7 +196,17 @@ Public Class KeywordTests
                      Assert.Equal(5, m.dgKeyword.Rows.Count - 1)
                      Go(m.cmbCommandKeywordCommand, "Delete Duplicate", m.btnGoKeywordCommand)
                      Assert.Equal("Cheap Pizza,pizza near me,thin crust", Shown(m, True))
-                 End Sub, sLists & "; INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, 1, 'thin crust'); INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, 1, 'Cheap Pizza')")
+                 End Sub, sLists & "; INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, 1, 'thin crust'); INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, 1, 'Cheap Pizza'); INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, 2, 'pizza near me')")
+    End Sub
+
+    ' With no list picked, the grid shows the category's keywords of no list; Delete Result - All
+    ' deletes those and leaves another category's.
+    <Fact>
+    Public Sub DeleteAllWithNoListKeepsOtherCategories()
+        WithMain(Sub(m, a)
+                     Go(m.cmbCommandKeyword, "Delete Result - All", m.btnGoKeyword)
+                     Assert.Equal("other loose", Ids("SELECT sKeyword FROM tblKeyword WHERE iKeywordListId = -1"))
+                 End Sub, sLists & "; INSERT INTO tblCategory(sCategory, iCountryId) VALUES('Wine', 1); INSERT INTO tblKeyword(iCategoryId, iKeywordListId, sKeyword) VALUES(1, -1, 'loose'), (2, -1, 'other loose')")
     End Sub
 
     ' The list's name is the query; each suggestion the stand-in computes from its sites is added.

@@ -30,6 +30,9 @@ Public Class OutputTests
                      Assert.Equal("cheap pizza" & vbCrLf & "pasta", Clipboard.GetText())
                      Go(m.cmbCommandOutput, "Clear", m.btnGoOutput)
                      Assert.Equal("", m.txtOutputInput.Text)
+                     ' An empty box copies nothing.
+                     Go(m.cmbCommandOutput, "Copy To Clipboard", m.btnGoOutput)
+                     Assert.Equal("cheap pizza" & vbCrLf & "pasta", Clipboard.GetText())
                  End Sub, KeywordTests.sLists)
     End Sub
 End Class
