@@ -173,8 +173,8 @@ Partial Public Class frmContactPro
                             "iKeywordId = " & dtQuery.Rows(0)("iKeywordId")
 
                 ' The row updated is the one FunctionImport_Helper_IsKeywordAvailable found (its id is
-                ' still in dtQuery). The existing row is set back to 'New' as well, so an updated keyword is picked
-                ' up by later sUsedStatus = 'New' selects just like an inserted one.
+                ' still in dtQuery). The existing row is set back to 'New' as well, so an updated
+                ' keyword is picked up by later sUsedStatus = 'New' selects just like an inserted one.
                 Call Db_Data_Execute("Update", sSql)
 
             End If
@@ -223,9 +223,9 @@ Partial Public Class frmContactPro
             End If
 
             ' A contact counts as present when the trimmed sUrl matches within the same list and
-            ' category, and the UPDATE below picks that matched row by its iContactId. The Trim in the
-            ' helper, the INSERT and the UPDATE must stay alike, or a URL with stray spaces is not
-            ' matched and gets inserted again.
+            ' category, and the UPDATE below picks that matched row by its iContactId. The Trim in
+            ' the helper, the INSERT and the UPDATE must stay alike, or a URL with stray spaces is
+            ' not matched and gets inserted again.
             If FunctionImport_Helper_IsUrlAvailable() = False Then
 
                 '//*********************
