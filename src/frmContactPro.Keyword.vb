@@ -1,4 +1,3 @@
-Imports System.Data.SqlServerCe
 Imports System
 Imports System.Drawing.Printing
 Imports System.Runtime.InteropServices

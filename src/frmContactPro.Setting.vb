@@ -1,4 +1,3 @@
-Imports WindowsApplication1.ContactPro.Database.MsAccess
 Imports System.Data.OleDb
 
 
