@@ -4,25 +4,25 @@ Partial Public Class frmContactPro
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Runs one statement through the shared cmCategory command. The first argument names the
-    ''' operation, not a list: "Insert", "Update", "Delete" or "Select". Any other text does
-    ''' nothing. Callers add parameters to cmCategory before the call and clear them after, because
-    ''' every statement reuses this one command object.
+    ''' Runs one statement through the shared cmCategory command. The statement type is "Insert",
+    ''' "Update", "Delete" or "Select"; any other text does nothing. Callers add parameters to
+    ''' cmCategory before the call and clear them after, because every statement reuses this one
+    ''' command object.
     ''' </summary>
-    Sub Db_Data_Execute(ByVal sContactListName As String, ByVal sSql As String)
-        If sContactListName = "Insert" Then
+    Sub Db_Data_Execute(ByVal sSqlType As String, ByVal sSql As String)
+        If sSqlType = "Insert" Then
             cmCategory.CommandText = sSql
             daCategory.InsertCommand = cmCategory
             daCategory.InsertCommand.ExecuteNonQuery()
-        ElseIf sContactListName = "Update" Then
+        ElseIf sSqlType = "Update" Then
             cmCategory.CommandText = sSql
             daCategory.UpdateCommand = cmCategory
             daCategory.UpdateCommand.ExecuteNonQuery()
-        ElseIf sContactListName = "Delete" Then
+        ElseIf sSqlType = "Delete" Then
             cmCategory.CommandText = sSql
             daCategory.DeleteCommand = cmCategory
             daCategory.DeleteCommand.ExecuteNonQuery()
-        ElseIf sContactListName = "Select" Then
+        ElseIf sSqlType = "Select" Then
             ' The shared result table is emptied before every select. A caller still reading rows
             ' from an earlier select loses them here.
             mDb.dtQuery.Clear()

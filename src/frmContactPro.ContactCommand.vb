@@ -187,12 +187,12 @@ Partial Public Class frmContactPro
     End Sub
 
     Public Function Contact_Command_Move_Helper_GetContactListId() As Long
-        Dim iContactListName As Long = -1
+        Dim iContactListId As Long = -1
         Db_Data_Execute("Select", "SELECT iContactListId FROM tblContactList WHERE iCategoryId = " & iCurCategoryId & " AND sContactListName = '" & Replace(sNewContactList, "'", "''") & "'")
         If mDb.dtQuery.Rows.Count > 0 Then
-            iContactListName = mDb.dtQuery.Rows(0)("iContactListId")
+            iContactListId = mDb.dtQuery.Rows(0)("iContactListId")
         End If
-        Return iContactListName
+        Return iContactListId
     End Function
 
     Public Function Contact_Command_Move_Helper_IsValid() As Boolean

@@ -275,7 +275,7 @@ Partial Public Class frmContactPro
     ' rows.
     Sub FillForm_Process_FillForm(ByVal wbFillForm As WebBrowser, ByVal dtFormField As DataTable)
 
-        Dim ltNotFoundCount As Long
+        Dim lNotFoundCount As Long
         Dim sField, sFieldAlias As String
         Dim sFieldValue As String
 
@@ -288,7 +288,7 @@ Partial Public Class frmContactPro
             If Not IsNothing(wbFillForm.Document.GetElementById(sField)) Then
 
                 If IsNothing(wbFillForm.Document.GetElementById(sFieldAlias)) AndAlso sFieldAlias <> "[click]" Then
-                    ltNotFoundCount += 1
+                    lNotFoundCount += 1
                     wbFillForm.Document.GetElementById(sField).SetAttribute("value", "Not Found ")
                 End If
 

@@ -461,10 +461,10 @@ Partial Public Class frmContactPro
             Dim wb As WebBrowser = wbGetSER
             Dim nodes As HtmlElementCollection = wb.Document.GetElementsByTagName("a")
             For Each element As HtmlElement In nodes
-                Dim liString As String = element.GetAttribute("href")
+                Dim sHref As String = element.GetAttribute("href")
                 Dim classValue As String = element.GetAttribute("class")
-                If Not liString Is Nothing And liString.Length <> 0 Then
-                    If liString.ToLower.Equals("description") Then
+                If Not sHref Is Nothing And sHref.Length <> 0 Then
+                    If sHref.ToLower.Equals("description") Then
                         Dim value As String = element.GetAttribute("content")
                     End If
                 End If

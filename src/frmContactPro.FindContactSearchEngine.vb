@@ -284,7 +284,7 @@ Partial Public Class frmContactPro
 
         Dim asCriteria() As String
         Dim bValid As Boolean
-        Dim bExcludeIsFound As Boolean
+        Dim bKeepLink As Boolean
         Dim bExcludeCriteria As Boolean
         Dim sLinkText As String
         Dim sLinkValue As String
@@ -298,7 +298,7 @@ Partial Public Class frmContactPro
 
         bExcludeCriteria = ((sGetSERMode = "Scrape - Get Link Text - Exclude") Or _
                 (sGetSERMode = "Scrape - Get Link Value - Exclude"))
-        bExcludeIsFound = False
+        bKeepLink = False
 
         asCriteria = FindContact_Interface_cmbValue2FindContact_Get.Split("|")
 
@@ -388,7 +388,7 @@ Partial Public Class frmContactPro
                     sUrlClean = FindContact_GetSER_Process_Clean(sLinkValue)
                     sUrlCleanAndInsert = sUrlClean
                     ' Reset for each link so that a kept link does not carry over to the next one.
-                    bExcludeIsFound = False
+                    bKeepLink = False
                     If FindContact_GetSER_Process_IsValid(sLinkValue) Then
                         ' VB And does not short-circuit, so every check here runs for every link,
                         ' including each database lookup, even after one has failed.
@@ -397,17 +397,16 @@ Partial Public Class frmContactPro
                             FindContact_FindTarget_Helper_IsAContactPage(sUrlClean) And _
                             Not sUrlClean.Contains("bing.com") Then
 
-                            ' Despite its name, bExcludeIsFound marks a link to keep. The link has
-                            ' passed every check above and Contact_Contact_Helper_IsUrlAvailable
-                            ' reported it as unknown.
+                            ' The link is kept when it has passed every check above and
+                            ' Contact_Contact_Helper_IsUrlAvailable reports it as unknown.
                             If Not Contact_Contact_Helper_IsUrlAvailable(sUrlCleanAndInsert) Then
-                                bExcludeIsFound = True
+                                bKeepLink = True
                             End If
                         End If
 
                     End If
 
-                    If bExcludeIsFound Then
+                    If bKeepLink Then
                         If sGetSERMode = "Research" Then
                             FindContact_GetSER_Process_InsertToTable(sUrlCleanAndInsert)
 
@@ -642,8 +641,8 @@ Partial Public Class frmContactPro
             "VALUES('" & Sql_Text(sUrl) & "','" & _
                             Sql_Text(asKeyword(iCurIndexKeywordGetSER)) & "','" & _
                                 Sql_Text(sCurSearchEngine) & "'," & _
+                                    iCurIndexPage + 1 & ",'" & _
                                     CStr(iCurIndexPage + 1) & ",'" & _
-                          "New" & "'" & _
                           ")"
 
         Db_Data_Execute("Insert", sSql)

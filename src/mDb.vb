@@ -30,21 +30,21 @@ Module mDb
         dtDb.Clear()
     End Sub
 
-    Public Sub Db_Data_Execute(ByVal sContactList As String, ByVal sSql As String)
+    Public Sub Db_Data_Execute(ByVal sSqlType As String, ByVal sSql As String)
 
-        If sContactList = "Insert" Then
+        If sSqlType = "Insert" Then
             cmDb.CommandText = sSql
             daDb.InsertCommand = cmDb
             daDb.InsertCommand.ExecuteNonQuery()
-        ElseIf sContactList = "Update" Then
+        ElseIf sSqlType = "Update" Then
             cmDb.CommandText = sSql
             daDb.UpdateCommand = cmDb
             daDb.UpdateCommand.ExecuteNonQuery()
-        ElseIf sContactList = "Delete" Then
+        ElseIf sSqlType = "Delete" Then
             cmDb.CommandText = sSql
             daDb.DeleteCommand = cmDb
             daDb.DeleteCommand.ExecuteNonQuery()
-        ElseIf sContactList = "Select" Then
+        ElseIf sSqlType = "Select" Then
             dtQuery.Clear()
             cmDb.CommandText = sSql
             daDb.SelectCommand = cmDb
@@ -54,21 +54,21 @@ Module mDb
 
     End Sub
 
-    Public Sub Db_Data_Execute2(ByVal sContactList As String, ByVal sSql As String, ByRef dtTable As DataTable)
+    Public Sub Db_Data_Execute2(ByVal sSqlType As String, ByVal sSql As String, ByRef dtTable As DataTable)
 
-        If sContactList = "Insert" Then
+        If sSqlType = "Insert" Then
             cmDb.CommandText = sSql
             daDb.InsertCommand = cmDb
             daDb.InsertCommand.ExecuteNonQuery()
-        ElseIf sContactList = "Update" Then
+        ElseIf sSqlType = "Update" Then
             cmDb.CommandText = sSql
             daDb.UpdateCommand = cmDb
             daDb.UpdateCommand.ExecuteNonQuery()
-        ElseIf sContactList = "Delete" Then
+        ElseIf sSqlType = "Delete" Then
             cmDb.CommandText = sSql
             daDb.DeleteCommand = cmDb
             daDb.DeleteCommand.ExecuteNonQuery()
-        ElseIf sContactList = "Select" Then
+        ElseIf sSqlType = "Select" Then
             dtTable.Clear()
             cmDb.CommandText = sSql
             daDb.SelectCommand = cmDb
