@@ -106,7 +106,7 @@ Partial Public Class frmContactPro
             iKeywordListId = Keyword_List_Helper_GetKeywordListIdFromKeywordList( _
                     FindContact_Interface_cmbValue1FindContact_Get)
             sSql = "SELECT iKeywordId, sKeyword FROM tblKeyword WHERE " & _
-                        "iKeywordListId = " & CStr(iKeywordListId) & " AND " & _
+                        "iKeywordListId = " & iKeywordListId & " AND " & _
                         "Len(sKeyword) > 0"
 
             Db_Data_Execute("Select", sSql)
@@ -206,11 +206,11 @@ Partial Public Class frmContactPro
         If sCurSearchEngine = "Google" Then
             ' Every engine pages by result offset at 10 per page, so iCurIndexPage 2 gives
             ' start=20, or b=20 for Yahoo and first=20 for Bing.
-            sUrlQuery = sUrlQuery & "&start=" & CStr(iCurIndexPage * 10)
+            sUrlQuery = sUrlQuery & "&start=" & iCurIndexPage * 10
         ElseIf sCurSearchEngine = "Yahoo" Then
-            sUrlQuery = sUrlQuery & "&b=" & CStr(iCurIndexPage * 10)
+            sUrlQuery = sUrlQuery & "&b=" & iCurIndexPage * 10
         ElseIf sCurSearchEngine = "Bing" Then
-            sUrlQuery = sUrlQuery & "&first=" & CStr(iCurIndexPage * 10)
+            sUrlQuery = sUrlQuery & "&first=" & iCurIndexPage * 10
         End If
     End Sub
 
@@ -218,11 +218,11 @@ Partial Public Class frmContactPro
         ' Indices are zero-based, so 1 is added for display. asKeyword must already hold the
         ' current keyword.
         lblKeywordIndex.Text = "Status: Getting Search Engine Result - " & _
-        "Keyword " & CStr(iCurIndexKeywordGetSER + 1) & " Of " & CStr(asKeyword.Length) & " " & _
+        "Keyword " & iCurIndexKeywordGetSER + 1 & " Of " & asKeyword.Length & " " & _
             "(" & asKeyword(iCurIndexKeywordGetSER) & "), " & _
-        "SearchEngine " & CStr(iCurIndexSearchEngine + 1) & " Of " & CStr(iTotalSearchEngine) & " " & _
+        "SearchEngine " & iCurIndexSearchEngine + 1 & " Of " & iTotalSearchEngine & " " & _
             "(" & sCurSearchEngine & "), " & _
-        "Page " & CStr(iCurIndexPage + 1) & " Of " & CStr(iTotalPage)
+        "Page " & iCurIndexPage + 1 & " Of " & iTotalPage
     End Sub
 
     Public Sub FindContact_GetSER_Process_UpdateStatus(ByVal sUsedStatus As String)
@@ -642,7 +642,7 @@ Partial Public Class frmContactPro
                             Sql_Text(asKeyword(iCurIndexKeywordGetSER)) & "','" & _
                                 Sql_Text(sCurSearchEngine) & "'," & _
                                     iCurIndexPage + 1 & ",'" & _
-                                    CStr(iCurIndexPage + 1) & ",'" & _
+                          "New" & "'" & _
                           ")"
 
         Db_Data_Execute("Insert", sSql)

@@ -663,7 +663,7 @@ Partial Public Class frmContactPro
     Sub FindContact_FindTarget_Process_UpdateProgress()
         ' Indices are zero-based, so 1 is added for display. The total counts every result row.
         lblKeywordIndex.Text = "Status: Finding Contact Form - " & _
-        "Url " & CStr(iCurrentGrandIndexFindTarget + 1) & " Of " & CStr(iGrandTotalFindTarget) & " " & _
+        "Url " & iCurrentGrandIndexFindTarget + 1 & " Of " & iGrandTotalFindTarget & " " & _
             "(" & asLinks(iCurIndexFindTarget) & ")"
     End Sub
 
