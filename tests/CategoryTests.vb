@@ -1,6 +1,6 @@
 Imports WindowsApplication1
 
-' Issue 3's tests drive the main window after login as a user does: text, Go, clicks.
+' These tests drive the main window after login as a user does: text, Go, clicks.
 Public MustInherit Class KeywordMainWindowTest
 
     ' A new install (plus the rows of sSetup unless bFresh is False) and the web stand-in, then
@@ -43,7 +43,7 @@ Public MustInherit Class KeywordMainWindowTest
     End Function
 End Class
 
-' C1 countries, C2 pick a country, C3 categories, C4 pick / next / previous, C5 bookmark.
+' Countries, picking a country, categories, picking / next / previous, the bookmark.
 Public Class CategoryTests
     Inherits KeywordMainWindowTest
 

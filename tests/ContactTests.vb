@@ -1,7 +1,7 @@
 Imports WindowsApplication1
 
-' U1 contact lists, U2 contacts, U3 contact commands, U4 form info: each run from the main
-' window after login, as a user clicks them.
+' Contact lists, contacts, contact commands, form info: each run from the main window after
+' login, as a user clicks them.
 Public Class ContactTests
 
     ' A category "Plumbers" with the contact list "Leads" (id 1) and the given contacts

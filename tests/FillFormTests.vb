@@ -1,7 +1,7 @@
 Imports System.IO
 Imports WindowsApplication1
 
-' P1 fill form, P2 the page's context menu, P3 the trial count: the Fill Form tab of the main
+' The fill form, the page's context menu, the trial count: the Fill Form tab of the main
 ' window on stored forms of the sample sites, each post read back from the web stand-in.
 Public Class FillFormTests
 

@@ -1,9 +1,8 @@
 Imports System.IO
 Imports WindowsApplication1
 
-' F1 search engine results and each site's contact form, F2 Verify Google Captcha and Add To 3.
-' Url List, F3 the result commands; run from the main window after login against the web
-' stand-in.
+' Search engine results and each site's contact form, Verify Google Captcha and Add To 3. Url
+' List, the result commands; run from the main window after login against the web stand-in.
 Public Class FindContactTests
 
     ' A category with the keyword list "Sites" (plumber and landscaping ticked), and the results

@@ -1,6 +1,6 @@
 Imports WindowsApplication1
 
-' K1 keyword lists, K2 keywords, K3 keyword commands, on Peru / Food.
+' Keyword lists, keywords, keyword commands, on Peru / Food.
 Public Class KeywordTests
     Inherits KeywordMainWindowTest
 

@@ -1,6 +1,6 @@
 Imports WindowsApplication1
 
-' L1 log in, L2 remember login, M1 the main window's start.
+' Log in, remember login, the main window's start.
 Public Class LoginTests
 
     Private Shared Function LogIn(ByVal sUserName As String, ByVal sPassword As String, Optional ByVal bRemember As Boolean = False) As frmLogin

@@ -1,6 +1,6 @@
 Imports WindowsApplication1
 
-' O1 the output page: Import To Keyword List, Copy To Clipboard, Clear.
+' The output page: Import To Keyword List, Copy To Clipboard, Clear.
 Public Class OutputTests
     Inherits KeywordMainWindowTest
 

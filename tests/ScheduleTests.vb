@@ -1,8 +1,8 @@
 Imports System.IO
 Imports WindowsApplication1
 
-' S1 schedule settings, S2 scheduled run (page time limit, statistics, repeat, trial count),
-' S3 schedule list, S4 contact list to result list.
+' Schedule settings, a scheduled run (page time limit, statistics, repeat, trial count), the
+' schedule list, contact list to result list.
 Public Class ScheduleTests
 
     Private Shared ReadOnly sPostsFile As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".local", "state", "contactpro", "web-posts.txt")

@@ -1,8 +1,7 @@
 Imports WindowsApplication1
 
-' G1 message lists, T1 title, T2 settings lists (Exclude, Report with Import Keyword), T3 / L4
-' log in automatically and data globally unique, A1 links and ad: run from the main window after
-' login.
+' Message lists, title, settings lists (Exclude, Report with Import Keyword), log in
+' automatically and data globally unique, links and ad: run from the main window after login.
 Public Class SettingTests
 
     ' Logs in (remembered) and shows the Setting tab with the given page of its own tabs.
@@ -207,7 +206,7 @@ Public Class SettingTests
               End Sub)
     End Sub
 
-    ' A1: a Trial-Off account gets the help links, which open their pages in the default browser
+    ' A Trial-Off account gets the help links, which open their pages in the default browser
     ' (stubs/bin/xdg-open records them); the ad panel shows the page the ad service names.
     <Fact>
     Public Sub HelpLinksOpenTheirPagesAndTheAdShows()
