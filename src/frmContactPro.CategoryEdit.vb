@@ -142,7 +142,7 @@ Partial Public Class frmContactPro
 #Region "Process"
 
     ''' <summary>
-    ''' These texts must match the strings compared in btnGoContactList_Click_1 and
+    ''' These texts must match the strings compared in btnGoCategoryEdit_Click and
     ''' Category_Edit_Logic_Delete.
     ''' </summary>
     Sub Category_Edit_Process_Init()
@@ -327,7 +327,7 @@ Partial Public Class frmContactPro
     ''' <summary>
     ''' Dispatches on the command combo text. An unrecognised text does nothing.
     ''' </summary>
-    Private Sub btnGoContactList_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoCategoryEdit.Click
+    Private Sub btnGoCategoryEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoCategoryEdit.Click
         If Category_Edit_Interface_CmbCategoryEdit_Get() = "" Then
             MsgBox("Empty Command, Please Select A Command")
         ElseIf Category_Edit_Interface_CmbCategoryEdit_Get() = "Add" Then

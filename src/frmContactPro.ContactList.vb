@@ -146,7 +146,7 @@ Partial Public Class frmContactPro
 
     End Sub
     '************************* Btn Go ****************
-    Private Sub btnGoContact_List_Click_2(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoContactList.Click
+    Private Sub btnGoContactList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoContactList.Click
         If Contact_List_Interface_CmbCommandContactList_Get() = "" Then
             MsgBox("Empty Command")
         ElseIf Contact_List_Interface_CmbCommandContactList_Get() = "Add" Then

@@ -1178,7 +1178,7 @@ Partial Public Class frmContactPro
         FillForm_ContextMenu_Logic_Add()
     End Sub
 
-    Private Sub AddNoByIdToolStripMenuItem1ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles AddNoByIdToolStripMenuItem1ToolStripMenuItem1.Click
+    Private Sub AddNoByIdToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddNoByIdToolStripMenuItem.Click
         sModeContextMenu = "By Id"
         sFieldValueContextMenu = "No"
         FillForm_ContextMenu_Logic_Add()

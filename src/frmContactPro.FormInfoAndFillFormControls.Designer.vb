@@ -30,7 +30,7 @@ Partial Class frmContactPro
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents FieldName As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FieldNameById As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ByIdToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddAddressByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddCityByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddMessageByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -39,7 +39,7 @@ Partial Class frmContactPro
     Friend WithEvents AddEmailByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddLastNameByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddNameByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AddNoByIdToolStripMenuItem1ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddNoByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddPhoneByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddStateByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddSubjectByIdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

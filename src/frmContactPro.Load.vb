@@ -54,6 +54,6 @@ Partial Public Class frmContactPro
     End Sub
 
     Private Sub btnUpgradeAccount_Click(sender As Object, e As EventArgs) Handles btnUpgradeAccount.Click
-        lnklblSubscribe_LinkClicked(sender, Nothing)
+        lnkUpgradeAccount_LinkClicked(sender, Nothing)
     End Sub
 End Class

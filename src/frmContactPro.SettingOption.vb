@@ -601,7 +601,7 @@ Partial Public Class frmContactPro
 
     End Sub
 
-    Private Sub lnklblSubscribe_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkUpgradeAccount.LinkClicked
+    Private Sub lnkUpgradeAccount_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkUpgradeAccount.LinkClicked
 
         System.Diagnostics.Process.Start("http://vendor.example/Redir/Keyword-Manager-Register_New_Account/?UserName=" & sUserName)
 
@@ -950,7 +950,7 @@ Partial Public Class frmContactPro
 
     End Sub
 
-    Private Sub frmManager_Invalidated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.InvalidateEventArgs)
+    Private Sub frmContactPro_Invalidated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.InvalidateEventArgs)
 
     End Sub
 
@@ -962,7 +962,7 @@ Partial Public Class frmContactPro
 
     End Sub
 
-    Private Sub frmManager_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+    Private Sub frmContactPro_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
 
     End Sub
 

@@ -382,10 +382,10 @@ Partial Class frmContactPro
         Me.AddSubjectByIdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AddUrlByIdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AddMessageByIdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ByIdToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ByIdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AddRadioByIdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AddButtonByIdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AddNoByIdToolStripMenuItem1ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AddNoByIdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.tabApp.SuspendLayout()
         Me.tabKeyword1.SuspendLayout()
         Me.abFindContact.SuspendLayout()
@@ -2749,7 +2749,7 @@ Partial Class frmContactPro
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FieldName, Me.FieldNameById, Me.ByIdToolStripMenuItem14})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FieldName, Me.FieldNameById, Me.ByIdToolStripMenuItem})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(181, 70)
         '
@@ -2767,12 +2767,12 @@ Partial Class frmContactPro
         Me.FieldNameById.Size = New System.Drawing.Size(180, 22)
         Me.FieldNameById.Text = "Field Name - By Id"
         '
-        'ByIdToolStripMenuItem14
+        'ByIdToolStripMenuItem
         '
-        Me.ByIdToolStripMenuItem14.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddRadioByIdToolStripMenuItem, Me.AddButtonByIdToolStripMenuItem, Me.AddNoByIdToolStripMenuItem1ToolStripMenuItem1})
-        Me.ByIdToolStripMenuItem14.Name = "ByIdToolStripMenuItem14"
-        Me.ByIdToolStripMenuItem14.Size = New System.Drawing.Size(180, 22)
-        Me.ByIdToolStripMenuItem14.Text = "By Id"
+        Me.ByIdToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddRadioByIdToolStripMenuItem, Me.AddButtonByIdToolStripMenuItem, Me.AddNoByIdToolStripMenuItem})
+        Me.ByIdToolStripMenuItem.Name = "ByIdToolStripMenuItem"
+        Me.ByIdToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
+        Me.ByIdToolStripMenuItem.Text = "By Id"
         '
         'AddCityToolStripMenuItem
         '
@@ -2882,11 +2882,11 @@ Partial Class frmContactPro
         Me.AddButtonByIdToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
         Me.AddButtonByIdToolStripMenuItem.Text = "Add Button"
         '
-        'AddNoByIdToolStripMenuItem1ToolStripMenuItem1
+        'AddNoByIdToolStripMenuItem
         '
-        Me.AddNoByIdToolStripMenuItem1ToolStripMenuItem1.Name = "AddNoByIdToolStripMenuItem1ToolStripMenuItem1"
-        Me.AddNoByIdToolStripMenuItem1ToolStripMenuItem1.Size = New System.Drawing.Size(152, 22)
-        Me.AddNoByIdToolStripMenuItem1ToolStripMenuItem1.Text = "Add No"
+        Me.AddNoByIdToolStripMenuItem.Name = "AddNoByIdToolStripMenuItem"
+        Me.AddNoByIdToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.AddNoByIdToolStripMenuItem.Text = "Add No"
         '
         'frmContactPro
         '

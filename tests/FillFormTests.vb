@@ -213,7 +213,7 @@ Public Class FillFormTests
     <InlineData("AddMessageByIdToolStripMenuItem", "txtName", "[message]")>
     <InlineData("AddRadioByIdToolStripMenuItem", "txtName", "[click]")>
     <InlineData("AddButtonByIdToolStripMenuItem", "txtName", "[click]")>
-    <InlineData("AddNoByIdToolStripMenuItem1ToolStripMenuItem1", "txtName", "No")>
+    <InlineData("AddNoByIdToolStripMenuItem", "txtName", "No")>
     <InlineData("AddCityToolStripMenuItem", "ctl00$Name", "[city]")>
     <InlineData("AddMessageToolStripMenuItem", "ctl00$Name", "[message]")>
     <InlineData("HToolStripMenuItem", "ctl00$Name", "H")>
