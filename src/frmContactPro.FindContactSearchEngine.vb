@@ -86,7 +86,6 @@ Partial Public Class frmContactPro
 
     Public Sub FindContact_GetSER_Process_SetKeywordList()
         Dim i As Integer
-        Dim j As Integer
         Dim iKeywordListId As Long
         Dim sSql As String
 
@@ -290,7 +289,6 @@ Partial Public Class frmContactPro
         Dim sLinkValue As String
         Dim sUrlClean As String
         Dim sUrlCleanAndInsert As String
-        Dim sUrlBase As String
 
         Dim i As Integer
         Dim iStart As Long

@@ -240,10 +240,7 @@ Partial Public Class frmContactPro
         txtKeyword.Text = sValue
     End Sub
     Function Keyword_Keyword_Interface_txtKeyword_Get() As String
-        Dim sKeyword As String
-
-        sKeyword = txtKeyword.Text
-        Keyword_Keyword_Interface_txtKeyword_Get = sKeyword
+        Keyword_Keyword_Interface_txtKeyword_Get = txtKeyword.Text
     End Function
 #End Region
 

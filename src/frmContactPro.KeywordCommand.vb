@@ -127,7 +127,6 @@ Partial Public Class frmContactPro
 
     Public Function Keyword_Command_Filter_Helper_IsValid() As Boolean
         Keyword_Command_Filter_Helper_IsValid = True
-        Dim bNoError As Boolean
         If Keyword_Command_Interface_cmbValue1KeywordCommand_Get.Length = 0 Then
             MsgBox("Input Is Empty")
             Return False
@@ -203,7 +202,7 @@ Partial Public Class frmContactPro
         Dim i As Integer, lTotalRows As Long
         Dim asColumn(), asKeyword() As String
 
-        Dim asKeywords(), sKeyword, sSql, sKeywordLength(), sVolume(), sBid() As String
+        Dim asKeywords(), sSql, sVolume(), sBid() As String
         Dim iVolume, iBid As Long
 
         For Each sLine As String In asFile
@@ -363,7 +362,6 @@ Partial Public Class frmContactPro
 
     Public Sub Keyword_Command_Process_Select()
         Dim iSelectedRow As Long = 0
-        Dim iPageSize As Long = 50
         Dim i As Integer
         Dim sSql As String
 
@@ -404,7 +402,6 @@ Partial Public Class frmContactPro
 
     Public Sub Keyword_Command_SelectByStatus_Process_Select()
         Dim iSelectedRow As Long = 0
-        Dim iPageSize As Long = 50
         Dim i As Integer
         Dim sSql As String
 
