@@ -286,7 +286,7 @@ Partial Class frmContactPro
         Me.lblCurrentUrlSchedule = New System.Windows.Forms.Label()
         Me.Label37 = New System.Windows.Forms.Label()
         Me.lblCycleStartTime = New System.Windows.Forms.Label()
-        Me.l = New System.Windows.Forms.Label()
+        Me.lblLastScheduleTitle = New System.Windows.Forms.Label()
         Me.lblLastSubmitSchedule = New System.Windows.Forms.Label()
         Me.Label41 = New System.Windows.Forms.Label()
         Me.lblTotalScheduleAllTime = New System.Windows.Forms.Label()
@@ -1994,7 +1994,7 @@ Partial Class frmContactPro
         Me.tabProgress.Controls.Add(Me.lblCurrentUrlSchedule)
         Me.tabProgress.Controls.Add(Me.Label37)
         Me.tabProgress.Controls.Add(Me.lblCycleStartTime)
-        Me.tabProgress.Controls.Add(Me.l)
+        Me.tabProgress.Controls.Add(Me.lblLastScheduleTitle)
         Me.tabProgress.Controls.Add(Me.lblLastSubmitSchedule)
         Me.tabProgress.Controls.Add(Me.Label41)
         Me.tabProgress.Controls.Add(Me.lblTotalScheduleAllTime)
@@ -2091,14 +2091,14 @@ Partial Class frmContactPro
         Me.lblCycleStartTime.TabIndex = 7
         Me.lblCycleStartTime.Text = "-"
         '
-        'l
+        'lblLastScheduleTitle
         '
-        Me.l.AutoSize = True
-        Me.l.Location = New System.Drawing.Point(10, 54)
-        Me.l.Name = "l"
-        Me.l.Size = New System.Drawing.Size(88, 13)
-        Me.l.TabIndex = 8
-        Me.l.Text = "Last Submit:"
+        Me.lblLastScheduleTitle.AutoSize = True
+        Me.lblLastScheduleTitle.Location = New System.Drawing.Point(10, 54)
+        Me.lblLastScheduleTitle.Name = "lblLastScheduleTitle"
+        Me.lblLastScheduleTitle.Size = New System.Drawing.Size(88, 13)
+        Me.lblLastScheduleTitle.TabIndex = 8
+        Me.lblLastScheduleTitle.Text = "Last Submit:"
         '
         'lblLastSubmitSchedule
         '

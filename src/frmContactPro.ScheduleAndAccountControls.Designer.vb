@@ -35,7 +35,7 @@ Partial Class frmContactPro
     Friend WithEvents Label40 As System.Windows.Forms.Label
     Friend WithEvents lblStartScheduleAllTime As System.Windows.Forms.Label
     Friend WithEvents btnResetScheduleAllTime As System.Windows.Forms.Button
-    Friend WithEvents l As System.Windows.Forms.Label
+    Friend WithEvents lblLastScheduleTitle As System.Windows.Forms.Label
     Friend WithEvents lblStatusFillForm As System.Windows.Forms.Label
     Friend WithEvents tmrPageTimeLimitSchedule As System.Windows.Forms.Timer
     Friend WithEvents cmbStatusSchedule As System.Windows.Forms.ComboBox
