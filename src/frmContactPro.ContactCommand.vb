@@ -323,7 +323,7 @@ Partial Public Class frmContactPro
         Dim sReg As String
         Dim oReg As Regex
         Dim oMatch As Match
-        Dim iRank As String
+        Dim sRank As String
         Dim sSql As String
 
         sReg = "(<REACH RANK="")([A-Za-z0-9]+)("" />)"
@@ -334,9 +334,9 @@ Partial Public Class frmContactPro
         If oMatch.Success Then
 
             ' This strips the wrapper from the match, e.g. <REACH RANK="12345" /> becomes 12345.
-            iRank = oMatch.ToString.Replace("<REACH RANK=""", "").Replace(""" />", "")
+            sRank = oMatch.ToString.Replace("<REACH RANK=""", "").Replace(""" />", "")
             ' DATE() is evaluated by the database, not the client.
-            sSql = "UPDATE tblContact SET iAlexa = " & iRank & ", dAlexaUpdated = DATE()" _
+            sSql = "UPDATE tblContact SET iAlexa = " & sRank & ", dAlexaUpdated = DATE()" _
             & " WHERE iContactId = " & dtAlexa.Rows(lIndex)("iContactId")
             Db_Data_Execute("Update", sSql)
         End If

@@ -299,10 +299,10 @@ Partial Public Class frmContactPro
 #End Region
 
 #Region "Update"
-    Public Sub FindContact_Process_Update(ByVal bMode As String)
+    Public Sub FindContact_Process_Update(ByVal sMode As String)
         Dim sSql As String
 
-        If bMode = "Auto" Then
+        If sMode = "Auto" Then
             sSql &= ",bSelected = True"
         End If
 
